@@ -1,0 +1,56 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ValveButton44 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ValveButton45 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ValveButton46 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ValveButton47 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ValveButton48 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents gb2 As System.Windows.Forms.GroupBox
+    Friend WithEvents StepComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents gb1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblStep0 As System.Windows.Forms.Label
+    Friend WithEvents lblLoop0 As System.Windows.Forms.Label
+    Friend WithEvents lblLoop As System.Windows.Forms.Label
+    Friend WithEvents lblStepLoop As System.Windows.Forms.Label
+    Friend WithEvents lblTimer As System.Windows.Forms.Label
+    Friend WithEvents lblStep As System.Windows.Forms.Label
+    Friend WithEvents pnlSL As System.Windows.Forms.Panel
+    Friend WithEvents tvSL As System.Windows.Forms.TreeView
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents HoldValveComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents SupplyValveComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents cmdNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdSYNC As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdTRG As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdLOOP As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdKill As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdFlush As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdALT1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdALT2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdALT3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdALT4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdManifold As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdPress As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl7 As System.Windows.Forms.Label
+    Friend WithEvents lbl6 As System.Windows.Forms.Label
+    Friend WithEvents KnobPanel As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdClean As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdSL As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSave As System.Windows.Forms.ToolStripMenuItem
+End Class

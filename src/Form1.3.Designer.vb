@@ -1,0 +1,55 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuSaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsSL As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuRS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuSeparator0 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuDS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDG As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAG As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents imgSL As System.Windows.Forms.ImageList
+    Friend WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents tmrSequence As System.Windows.Forms.Timer
+    Friend WithEvents mnuSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdCleanRun As System.Windows.Forms.ToolStripButton
+    Friend WithEvents txtClean As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents lblReturn As System.Windows.Forms.Label
+    Friend WithEvents lblStop As System.Windows.Forms.Label
+    Friend WithEvents lblRun As System.Windows.Forms.Label
+    Friend WithEvents lblPress As System.Windows.Forms.Label
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents nudCalSensor As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblDownload As System.Windows.Forms.Label
+    Friend WithEvents txtSN As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents cmdOK As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuUF As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSYNC As System.Windows.Forms.Label
+    Friend WithEvents lblF As System.Windows.Forms.Label
+    Friend WithEvents lblA1 As System.Windows.Forms.Label
+    Friend WithEvents lblA2 As System.Windows.Forms.Label
+    Friend WithEvents lblA3 As System.Windows.Forms.Label
+    Friend WithEvents lblA4 As System.Windows.Forms.Label
+    Friend WithEvents cmdLatch As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdRecord As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sprProject As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuProject As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdDM As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TxtStartStep As System.Windows.Forms.TextBox
+    Friend WithEvents lblStartStep As System.Windows.Forms.Label
+    Friend WithEvents P1Button As System.Windows.Forms.Button
+    Friend WithEvents Button1P As System.Windows.Forms.Button
+    Friend WithEvents TxtPressSetUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TxtPressSet As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,24 @@
+Public Class frmAbout
+    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim i As Long
+
+
+        ' Command 10 requests the serial number; readSN makes the reader thread copy bytes 1 to 10
+        ' of the next packet into serialNumber.
+        bufferOUT(0) = 10
+        sendOutput()
+        readSN = True
+        ' The empty loop only waits for that reply; if none has arrived, the previous serialNumber
+        ' is shown.
+        For i = 1 To 8000000
+        Next
+        Label1.Text() = "OctaflowIIx64" & " " & String.Format("Version {0}", My.Application.Info.Version.ToString)
+        Label3.Text() = "Licensee: " & My.Application.Info.CompanyName()
+        Label4.Text() = "Device SN: " & serialNumber
+        Label5.Text() = "Contact: +001 (555) 555-0100  support@vendor.example"
+    End Sub
+
+    Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
+        Me.Close()
+    End Sub
+End Class
