@@ -17,13 +17,13 @@ Partial Public Class Form1
     Dim activeNode As New TreeNode
     Dim timerFont1 As New Font("Arial", 12, FontStyle.Bold)
     Dim timerFont2 As New Font("Arial", 9, FontStyle.Bold)
-    Dim frmPMActive As New ValveSequenceForm
-    Dim ActiveSequenceForm As New ValveSequenceForm
-    Dim pressUnits As String = "PSI"
-    Dim changePressUnits As Boolean = False
-    Dim changeTimeUnits As Boolean = False
+    Friend frmPMActive As ValveSequenceForm
+    Dim ActiveSequenceForm As ValveSequenceForm
+    Friend pressUnits As String = "PSI"
+    Friend changePressUnits As Boolean = False
+    Friend changeTimeUnits As Boolean = False
     Dim recValve(40) As Byte
-    Dim timeUnits As String = "MS"
+    Friend timeUnits As String = "MS"
     Dim pressUpdateEnable As Boolean = False
     Dim pressChangedByKnobArrow As Boolean = False
     Dim valveCount As Integer = 0
@@ -437,45 +437,45 @@ Partial Public Class Form1
     Public lblreturntip As New tooltip
 
     Dim oldStep As Integer = 0
-    Dim Itemvalve1 As New ToolStripMenuItem("Valve 1")
-    Dim Itemvalve2 As New ToolStripMenuItem("Valve 2")
-    Dim Itemvalve3 As New ToolStripMenuItem("Valve 3")
-    Dim Itemvalve4 As New ToolStripMenuItem("Valve 4")
-    Dim Itemvalve5 As New ToolStripMenuItem("Valve 5")
-    Dim Itemvalve6 As New ToolStripMenuItem("Valve 6")
-    Dim Itemvalve7 As New ToolStripMenuItem("Valve 7")
-    Dim Itemvalve8 As New ToolStripMenuItem("Valve 8")
-    Dim Itemvalve9 As New ToolStripMenuItem("Valve 9")
-    Dim Itemvalve10 As New ToolStripMenuItem("Valve 10")
-    Dim Itemvalve11 As New ToolStripMenuItem("Valve 11")
-    Dim Itemvalve12 As New ToolStripMenuItem("Valve 12")
-    Dim Itemvalve13 As New ToolStripMenuItem("Valve 13")
-    Dim Itemvalve14 As New ToolStripMenuItem("Valve 14")
-    Dim Itemvalve15 As New ToolStripMenuItem("Valve 15")
-    Dim Itemvalve16 As New ToolStripMenuItem("Valve 16")
-    Dim Itemvalve17 As New ToolStripMenuItem("Valve 17")
-    Dim Itemvalve18 As New ToolStripMenuItem("Valve 18")
-    Dim Itemvalve19 As New ToolStripMenuItem("Valve 19")
-    Dim Itemvalve20 As New ToolStripMenuItem("Valve 20")
-    Dim Itemvalve21 As New ToolStripMenuItem("Valve 21")
-    Dim Itemvalve22 As New ToolStripMenuItem("Valve 22")
-    Dim Itemvalve23 As New ToolStripMenuItem("Valve 23")
-    Dim Itemvalve24 As New ToolStripMenuItem("Valve 24")
-    Dim Itemvalve25 As New ToolStripMenuItem("Valve 25")
-    Dim Itemvalve26 As New ToolStripMenuItem("Valve 26")
-    Dim Itemvalve27 As New ToolStripMenuItem("Valve 27")
-    Dim Itemvalve28 As New ToolStripMenuItem("Valve 28")
-    Dim Itemvalve29 As New ToolStripMenuItem("Valve 29")
-    Dim Itemvalve30 As New ToolStripMenuItem("Valve 30")
-    Dim Itemvalve31 As New ToolStripMenuItem("Valve 31")
-    Dim Itemvalve32 As New ToolStripMenuItem("Valve 32")
-    Dim ItemPause As New ToolStripMenuItem("Pause for Specified Time")
-    Dim ItemWaitForUser As New ToolStripMenuItem("Wait for User to Press F10 Key")
-    Dim ItemWaitForInput As New ToolStripMenuItem("Wait for External Trigger")
-    Dim ItemWait As New ToolStripMenuItem("Wait for Trigger or User")
-    Dim ItemALT1 As New ToolStripMenuItem("ALT 1")
-    Dim ItemALT2 As New ToolStripMenuItem("ALT 2")
-    Dim ItemALT3 As New ToolStripMenuItem("ALT 3")
-    Dim ItemALT4 As New ToolStripMenuItem("ALT 4")
-    Dim ItemFlush As New ToolStripMenuItem("FLUSH")
+    Friend Itemvalve1 As New ToolStripMenuItem("Valve 1")
+    Friend Itemvalve2 As New ToolStripMenuItem("Valve 2")
+    Friend Itemvalve3 As New ToolStripMenuItem("Valve 3")
+    Friend Itemvalve4 As New ToolStripMenuItem("Valve 4")
+    Friend Itemvalve5 As New ToolStripMenuItem("Valve 5")
+    Friend Itemvalve6 As New ToolStripMenuItem("Valve 6")
+    Friend Itemvalve7 As New ToolStripMenuItem("Valve 7")
+    Friend Itemvalve8 As New ToolStripMenuItem("Valve 8")
+    Friend Itemvalve9 As New ToolStripMenuItem("Valve 9")
+    Friend Itemvalve10 As New ToolStripMenuItem("Valve 10")
+    Friend Itemvalve11 As New ToolStripMenuItem("Valve 11")
+    Friend Itemvalve12 As New ToolStripMenuItem("Valve 12")
+    Friend Itemvalve13 As New ToolStripMenuItem("Valve 13")
+    Friend Itemvalve14 As New ToolStripMenuItem("Valve 14")
+    Friend Itemvalve15 As New ToolStripMenuItem("Valve 15")
+    Friend Itemvalve16 As New ToolStripMenuItem("Valve 16")
+    Friend Itemvalve17 As New ToolStripMenuItem("Valve 17")
+    Friend Itemvalve18 As New ToolStripMenuItem("Valve 18")
+    Friend Itemvalve19 As New ToolStripMenuItem("Valve 19")
+    Friend Itemvalve20 As New ToolStripMenuItem("Valve 20")
+    Friend Itemvalve21 As New ToolStripMenuItem("Valve 21")
+    Friend Itemvalve22 As New ToolStripMenuItem("Valve 22")
+    Friend Itemvalve23 As New ToolStripMenuItem("Valve 23")
+    Friend Itemvalve24 As New ToolStripMenuItem("Valve 24")
+    Friend Itemvalve25 As New ToolStripMenuItem("Valve 25")
+    Friend Itemvalve26 As New ToolStripMenuItem("Valve 26")
+    Friend Itemvalve27 As New ToolStripMenuItem("Valve 27")
+    Friend Itemvalve28 As New ToolStripMenuItem("Valve 28")
+    Friend Itemvalve29 As New ToolStripMenuItem("Valve 29")
+    Friend Itemvalve30 As New ToolStripMenuItem("Valve 30")
+    Friend Itemvalve31 As New ToolStripMenuItem("Valve 31")
+    Friend Itemvalve32 As New ToolStripMenuItem("Valve 32")
+    Friend ItemPause As New ToolStripMenuItem("Pause for Specified Time")
+    Friend ItemWaitForUser As New ToolStripMenuItem("Wait for User to Press F10 Key")
+    Friend ItemWaitForInput As New ToolStripMenuItem("Wait for External Trigger")
+    Friend ItemWait As New ToolStripMenuItem("Wait for Trigger or User")
+    Friend ItemALT1 As New ToolStripMenuItem("ALT 1")
+    Friend ItemALT2 As New ToolStripMenuItem("ALT 2")
+    Friend ItemALT3 As New ToolStripMenuItem("ALT 3")
+    Friend ItemALT4 As New ToolStripMenuItem("ALT 4")
+    Friend ItemFlush As New ToolStripMenuItem("FLUSH")
 End Class

@@ -584,6 +584,9 @@ Partial Public Class Form1
 
     End Sub
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Made here, once Form1 exists: a sequence window reads the Form1 default instance as it is made.
+        frmPMActive = New ValveSequenceForm
+        ActiveSequenceForm = New ValveSequenceForm
 
         lbldownloadtip.ShowAlways = True
         lblruntip.ShowAlways = True

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Windows.Forms.CheckBox
 Imports CyUSB
 Imports System.Reflection
-Imports System.String
 Imports System.Drawing.Drawing2D
 
 Partial Public Class Form1
@@ -131,8 +130,8 @@ Partial Public Class Form1
             f.Show()
             Dim s = objReader.ReadLine
 
-            ' The "Verx64" header line is read and consumed, but it does not change how the rest
-            ' is parsed. Older files without it are read by convertFile.
+            ' The "Verx64" header line is read and consumed; OFD1_FileOk sends older files
+            ' without it to convertFile.
             Select Case s
                 Case "Verx64"
 
@@ -699,7 +698,12 @@ Partial Public Class Form1
         ' One dialog serves both project open and firmware upgrade. Its Title decides which one
         ' runs.
         If OpenDialog.Title = "Open Project" Then
-            openProject(OpenDialog.FileName)
+            ' A file without the "Verx64" header line is in the older layout.
+            If IO.File.ReadLines(OpenDialog.FileName).FirstOrDefault() = "Verx64" Then
+                openProject(OpenDialog.FileName)
+            Else
+                convertFile(OpenDialog.FileName)
+            End If
         Else
             upgradeFirmware(OpenDialog.FileName)
         End If

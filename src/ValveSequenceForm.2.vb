@@ -1,7 +1,7 @@
 Partial Public Class ValveSequenceForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub SplitContainer1_Panel1_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MainSplitter.MouseUp
+    Private Sub SplitContainer1_Panel1_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MainSplitter.Panel1.MouseUp
 
         Dim f As Integer = 0
 
@@ -96,9 +96,9 @@ Partial Public Class ValveSequenceForm
                     Call StepGrid.Rows.Add(StepGrid.RowCount, "OFF", valves(f).Number, valves(f).Solution, "", Format$(Calculations.convertPress(valves(f).Pressure, "PSI", unitsPress), "#0.00"), "", valves(f).SpikeVolt, valves(f).SpikeTime, "OFF")
 
                     'select and ALT
-                    StepGrid.Rows(1).Cells("colALT").Value = AltImageList.Images(0)
+                    StepGrid.Rows(StepGrid.RowCount - 2).Cells("colALT").Value = AltImageList.Images(0)
                     'Use tag value as auto value for next row
-                    StepGrid.Rows(1).Cells("colALT").Tag = "0"
+                    StepGrid.Rows(StepGrid.RowCount - 2).Cells("colALT").Tag = "0"
 
                     ' Scrolls so the newly added last row is in view.
                     StepGrid.FirstDisplayedScrollingRowIndex = StepGrid.RowCount - 1

@@ -281,7 +281,7 @@ Partial Public Class ValveSequenceForm
     End Sub
 
 
-    Private Sub cmsPS_Opening(sender As Object, e As CancelEventArgs) Handles cmsPS.Opening
+    Private Sub cmsPS_Opening(sender As Object, e As CancelEventArgs) Handles ValveContextMenu.Opening
         Dim tmpVNoffset2 As Integer
 
         tmpVNoffset2 = DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100

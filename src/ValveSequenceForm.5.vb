@@ -286,7 +286,7 @@ Partial Public Class ValveSequenceForm
                             txtP.Text = Format(convertPress(Val(txtP.Text), "PSI", unitsPress), "#0.00")
                             StepGrid.Columns("colPressure").HeaderText = "Pressure (mmHg)"
                             Form1.lblPress.Text = Format(convertPress(Val(Form1.lblPress.Text), "PSI", unitsPress), "#0.00")
-                            Form1.TxtPressSetUpDown.Text = Format(convertPress(Val(Form1.TxtPressSetUpDown.Text), "PSI", unitsPress), "#0.00")
+                            Form1.TxtPressSet.Text = Format(convertPress(Val(Form1.TxtPressSet.Text), "PSI", unitsPress), "#0.00")
 
                             For i As Integer = 0 To StepGrid.RowCount - 2
                                 StepGrid.Rows(i).Cells("colPressure").Value = Format(convertPress(Val(StepGrid.Rows(i).Cells("colPressure").Value), "PSI", unitsPress), "#0.00")
@@ -298,7 +298,7 @@ Partial Public Class ValveSequenceForm
                             txtP.Text = Format(convertPress(Val(txtP.Text), "mmHg", unitsPress), "#0.00")
                             StepGrid.Columns("colPressure").HeaderText = "Pressure (mbar)"
                             Form1.lblPress.Text = Format(convertPress(Val(Form1.lblPress.Text), "mmHg", unitsPress), "#0.00")
-                            Form1.TxtPressSetUpDown.Text = Format(convertPress(Val(Form1.TxtPressSetUpDown.Text), "mmHg", unitsPress), "#0.00")
+                            Form1.TxtPressSet.Text = Format(convertPress(Val(Form1.TxtPressSet.Text), "mmHg", unitsPress), "#0.00")
                             For i As Integer = 0 To StepGrid.RowCount - 2
                                 StepGrid.Rows(i).Cells("colPressure").Value = Format(convertPress(Val(StepGrid.Rows(i).Cells("colPressure").Value), "mmHg", unitsPress), "#0.00")
                             Next i
@@ -309,7 +309,7 @@ Partial Public Class ValveSequenceForm
                             txtP.Text = Format(convertPress(Val(txtP.Text), "mbar", unitsPress), "#0.00")
                             StepGrid.Columns("colPressure").HeaderText = "Pressure (kPa)"
                             Form1.lblPress.Text = Format(convertPress(Val(Form1.lblPress.Text), "mbar", unitsPress), "#0.00")
-                            Form1.TxtPressSetUpDown.Text = Format(convertPress(Val(Form1.TxtPressSetUpDown.Text), "mbar", unitsPress), "#0.00")
+                            Form1.TxtPressSet.Text = Format(convertPress(Val(Form1.TxtPressSet.Text), "mbar", unitsPress), "#0.00")
                             For i As Integer = 0 To StepGrid.RowCount - 2
                                 StepGrid.Rows(i).Cells("colPressure").Value = Format(convertPress(Val(StepGrid.Rows(i).Cells("colPressure").Value), "mbar", unitsPress), "#0.00")
                             Next i
@@ -320,7 +320,7 @@ Partial Public Class ValveSequenceForm
                             txtP.Text = Format(convertPress(Val(txtP.Text), "kPa", unitsPress), "#0.00")
                             StepGrid.Columns("colPressure").HeaderText = "Pressure (PSI)"
                             Form1.lblPress.Text = Format(convertPress(Val(Form1.lblPress.Text), "kPa", unitsPress), "#0.00")
-                            Form1.TxtPressSetUpDown.Text = Format(convertPress(Val(Form1.TxtPressSetUpDown.Text), "kPa", unitsPress), "#0.00")
+                            Form1.TxtPressSet.Text = Format(convertPress(Val(Form1.TxtPressSet.Text), "kPa", unitsPress), "#0.00")
                             For i As Integer = 0 To StepGrid.RowCount - 2
                                 StepGrid.Rows(i).Cells("colPressure").Value = Format(convertPress(Val(StepGrid.Rows(i).Cells("colPressure").Value), "kPa", unitsPress), "#0.00")
                             Next i
@@ -380,7 +380,7 @@ Partial Public Class ValveSequenceForm
     End Sub
 
     'resize events
-    Private Sub spc2_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles spc2.SizeChanged
+    Private Sub spc2_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailSplitter.SizeChanged
         ' The off-screen bitmap is rebuilt at the panel's new size on every resize so that drawPS
         ' draws at full size.
         _psBitmap = New Bitmap(MainSplitter.Panel1.ClientSize.Width, MainSplitter.Panel1.ClientSize.Height)
@@ -399,7 +399,7 @@ Partial Public Class ValveSequenceForm
 
     End Sub
 
-    Private Sub txtVNum_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtVNum.MouseDown
+    Private Sub txtVNum_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValveNumberBox.MouseDown
     End Sub
 
 

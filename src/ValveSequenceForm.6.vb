@@ -36,6 +36,11 @@ Partial Public Class ValveSequenceForm
                         insertStep = e.ClickedItem.ToString()
                 End Select
 
+                ' "Valve N" is the project valve numbered N, which need not sit in slot N of the
+                ' sorted list, so the cases below read the valves by number.
+                Dim valves(32) As Valve
+                For k As Integer = 1 To Me.valves(0).Number : valves(Me.valves(k).Number) = Me.valves(k) : Next
+
                 ' Any exception from an insert is swallowed and the steps below still run. Valve
                 ' steps need valves(1) to valves(32) and convertPress to succeed.
                 Try

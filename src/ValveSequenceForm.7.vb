@@ -141,7 +141,7 @@ Partial Public Class ValveSequenceForm
 
     End Sub
 #Region "colPressVisual"
-    Private Sub sb1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValveScrollBar.ValueChanged
+    Private Sub sb1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValueScrollBar.ValueChanged
         drawPS()
     End Sub
 
@@ -257,7 +257,7 @@ Partial Public Class ValveSequenceForm
             StepGrid.Rows(i).Cells("colPressure").Value =
             Format(convertPress(Val(StepGrid.Rows(i).Cells("colPressure").Value), unitsPress, "mmHg"), "#0.00")
         Next
-        Form1.TxtPressSetUpDown.Text = Format(convertPress(Val(Form1.TxtPressSetUpDown.Text), unitsPress, "mmHg"), "#0.00")
+        Form1.TxtPressSet.Text = Format(convertPress(Val(Form1.TxtPressSet.Text), unitsPress, "mmHg"), "#0.00")
         Form1.lblPress.Text = Format(convertPress(Val(Form1.lblPress.Text), unitsPress, "mmHg"), "#0.00")
 
         Label3.Text = "Pressure (mmHg)"
@@ -274,7 +274,7 @@ Partial Public Class ValveSequenceForm
             StepGrid.Rows(i).Cells("colPressure").Value =
             Format(convertPress(Val(StepGrid.Rows(i).Cells("colPressure").Value), unitsPress, "kPa"), "#0.00")
         Next
-        Form1.TxtPressSetUpDown.Text = Format(convertPress(Val(Form1.TxtPressSetUpDown.Text), unitsPress, "kPa"), "#0.00")
+        Form1.TxtPressSet.Text = Format(convertPress(Val(Form1.TxtPressSet.Text), unitsPress, "kPa"), "#0.00")
         Form1.lblPress.Text = Format(convertPress(Val(Form1.lblPress.Text), unitsPress, "kPa"), "#0.00")
 
         Label3.Text = "Pressure (kPa)"
@@ -291,7 +291,7 @@ Partial Public Class ValveSequenceForm
             StepGrid.Rows(i).Cells("colPressure").Value =
             Format(convertPress(Val(StepGrid.Rows(i).Cells("colPressure").Value), unitsPress, "mbar"), "#0.00")
         Next
-        Form1.TxtPressSetUpDown.Text = Format(convertPress(Val(Form1.TxtPressSetUpDown.Text), unitsPress, "mbar"), "#0.00")
+        Form1.TxtPressSet.Text = Format(convertPress(Val(Form1.TxtPressSet.Text), unitsPress, "mbar"), "#0.00")
         Form1.lblPress.Text = Format(convertPress(Val(Form1.lblPress.Text), unitsPress, "mbar"), "#0.00")
 
         Label3.Text = "Pressure (mbar)"
@@ -308,7 +308,7 @@ Partial Public Class ValveSequenceForm
             StepGrid.Rows(i).Cells("colPressure").Value =
             Format(convertPress(Val(StepGrid.Rows(i).Cells("colPressure").Value), unitsPress, "PSI"), "#0.00")
         Next
-        Form1.TxtPressSetUpDown.Text = Format(convertPress(Val(Form1.TxtPressSetUpDown.Text), unitsPress, "PSI"), "#0.00")
+        Form1.TxtPressSet.Text = Format(convertPress(Val(Form1.TxtPressSet.Text), unitsPress, "PSI"), "#0.00")
         Form1.lblPress.Text = Format(convertPress(Val(Form1.lblPress.Text), unitsPress, "PSI"), "#0.00")
 
         Label3.Text = "Pressure (PSI)"

@@ -24,12 +24,12 @@ Partial Public Class ValveSequenceForm
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Private WithEvents ValveNumberBox As System.Windows.Forms.TextBox
+    Friend WithEvents ValveNumberBox As System.Windows.Forms.TextBox
     Private WithEvents SolutionLabel As System.Windows.Forms.Label
     Private WithEvents lblALTimage As System.Windows.Forms.Label
     Private WithEvents lblALTimageB As System.Windows.Forms.Label
-    Private WithEvents AltImageList As System.Windows.Forms.ImageList
-    Private WithEvents rtbNotes As System.Windows.Forms.RichTextBox
+    Friend WithEvents AltImageList As System.Windows.Forms.ImageList
+    Friend WithEvents rtbNotes As System.Windows.Forms.RichTextBox
     Private WithEvents LoopBox As System.Windows.Forms.GroupBox
     Private WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Private WithEvents txtLEnd As System.Windows.Forms.TextBox
@@ -87,7 +87,7 @@ Partial Public Class ValveSequenceForm
     Friend WithEvents colFLUSH As System.Windows.Forms.DataGridViewButtonColumn
     Friend WithEvents colALT As System.Windows.Forms.DataGridViewImageColumn
     Private WithEvents txtFlow As System.Windows.Forms.TextBox
-    Private WithEvents mnuInsertRow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuInsertRow As System.Windows.Forms.ToolStripMenuItem
     Private WithEvents cmbVP As System.Windows.Forms.ComboBox
     Private WithEvents Label5 As System.Windows.Forms.Label
 
