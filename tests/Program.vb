@@ -3,6 +3,15 @@ Imports System.Runtime.ExceptionServices
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: TestCollectionOrderer("Tests.ExitLast", "Tests")>
+
+''' <summary>File > Exit ends the program, so its test class runs after all the others.</summary>
+Public Class ExitLast
+    Implements Xunit.ITestCollectionOrderer
+    Public Function OrderTestCollections(collections As IEnumerable(Of Xunit.Abstractions.ITestCollection)) As IEnumerable(Of Xunit.Abstractions.ITestCollection) Implements Xunit.ITestCollectionOrderer.OrderTestCollections
+        Return collections.OrderBy(Function(c) c.DisplayName.Contains("ExitTests")).ThenBy(Function(c) c.DisplayName)
+    End Function
+End Class
 
 ''' <summary>
 ''' Starts the program once, as its users do (its own Main, on one STA thread that keeps every form),
@@ -69,11 +78,14 @@ Friend Module Program
     ''' Runs the action on the program's thread; each message box shown meanwhile, on any thread, is
     ''' read and closed with the given answer. Returns their texts.
     ''' </summary>
-    Friend Function Messages(action As Action, Optional answer As DialogResult = DialogResult.OK) As List(Of String)
+    Friend Function Messages(action As Action, Optional answer As DialogResult = DialogResult.OK, Optional file As String = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         OnUi(Sub()
                  Dim closer As New Windows.Forms.Timer With {.Interval = 50}
-                 AddHandler closer.Tick, Sub() CloseMessageBoxes(seen, answer)
+                 AddHandler closer.Tick, Sub()
+                                             CloseMessageBoxes(seen, answer)
+                                             If file IsNot Nothing Then AcceptFileDialog(file)
+                                         End Sub
                  closer.Start()
                  Try
                      action()
@@ -95,6 +107,64 @@ Friend Module Program
             If box.InvokeRequired Then box.Invoke(close) Else close()
         Next
     End Sub
+
+    ''' <summary>Types the file name into an open Open or Save dialog and presses its button.</summary>
+    Private Sub AcceptFileDialog(file As String)
+        If Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "DialogForm" AndAlso f.Visible) Then Exit Sub
+        For Each dialog As FileDialog In {Main.OpenDialog, Main.SaveDialog}
+            Dim box = CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Control)
+            If box IsNot Nothing AndAlso box.FindForm() IsNot Nothing AndAlso box.FindForm().Visible Then
+                box.Text = file
+                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {Nothing, EventArgs.Empty})
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Calls a handler of the program by name, for controls that have no click of their own.</summary>
+    Friend Function Handler(target As Object, name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static).Invoke(target, args)
+    End Function
+
+    Friend Function Field(target As Object, name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+    End Function
+
+    Friend Sub SetField(target As Object, name As String, value As Object)
+        target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(target, value)
+    End Sub
+
+    Friend Function Mouse(Optional button As MouseButtons = MouseButtons.Left, Optional x As Integer = 0, Optional y As Integer = 0) As MouseEventArgs
+        Return New MouseEventArgs(button, 1, x, y, 0)
+    End Function
+
+    Friend Function Key(keyData As Keys) As KeyEventArgs
+        Return New KeyEventArgs(keyData)
+    End Function
+
+    ''' <summary>The point of the valve in slot <paramref name="slot"/> of the valve space, as drawPS lays it out.</summary>
+    Friend Function ValvePoint(f As ValveSequenceForm, slot As Integer) As Drawing.Point
+        Dim numberHeight As Integer = TextRenderer.MeasureText("H", New Drawing.Font("Arial Black", 20)).Height
+        Dim x As Integer = 100 - f.DetailSplitter.Panel1.ClientSize.Width * f.ValueScrollBar.Value / 100 + (slot - 1) * (56 + 40) + 28
+        Return New Drawing.Point(x, 20 + 30 + numberHeight / 2)
+    End Function
+
+    Friend Sub ClickValve(f As ValveSequenceForm, slot As Integer, Optional button As MouseButtons = MouseButtons.Left, Optional below As Integer = 0)
+        Dim p = ValvePoint(f, slot)
+        Handler(f, "SplitContainer1_Panel1_MouseUp", f.MainSplitter.Panel1, Mouse(button, p.X, p.Y + below))
+    End Sub
+
+    ''' <summary>Adds a valve as a user does: Add Valve (or a library solution), its number, Enter.</summary>
+    Friend Sub AddValve(f As ValveSequenceForm, number As Integer, Optional solution As String = Nothing)
+        If solution Is Nothing Then Handler(f, "lblAddValve_Click", f, EventArgs.Empty) Else f.drawValve(solution)
+        f.ValveNumberBox.Text = number
+        Handler(f, "txtVNum_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
+    End Sub
+
+    Friend Function TempFile(extension As String, Optional text As String = Nothing) As String
+        Dim file As String = Path.Combine(StandIn, Guid.NewGuid().ToString("N") & extension)
+        If text IsNot Nothing Then IO.File.WriteAllText(file, text)
+        Return file
+    End Function
 
     ''' <summary>Waits, with the program's thread running freely, until the check holds there.</summary>
     Friend Function WaitFor(check As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
@@ -125,6 +195,11 @@ Friend Module Program
                      child.Close()
                  Next
                  Main.turnValvesOff()
+                 SetField(Main, "valveCount", 0)
+                 SetField(Main, "lastValve", 0)
+                 Main.pressUnits = "PSI"
+                 Main.lbl6.Text = "(PSI)"
+                 Main.timeUnits = "MS"
              End Sub)
     End Sub
 
