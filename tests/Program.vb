@@ -126,7 +126,9 @@ Friend Module Program
     End Function
 
     Friend Function Field(target As Object, name As String) As Object
-        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+        ' A WithEvents field keeps its value in a field named with a leading underscore.
+        Dim found = If(target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance), target.GetType().GetField("_" & name, BindingFlags.NonPublic Or BindingFlags.Instance))
+        Return found.GetValue(target)
     End Function
 
     Friend Sub SetField(target As Object, name As String, value As Object)
@@ -144,7 +146,8 @@ Friend Module Program
     ''' <summary>The point of the valve in slot <paramref name="slot"/> of the valve space, as drawPS lays it out.</summary>
     Friend Function ValvePoint(f As ValveSequenceForm, slot As Integer) As Drawing.Point
         Dim numberHeight As Integer = TextRenderer.MeasureText("H", New Drawing.Font("Arial Black", 20)).Height
-        Dim x As Integer = 100 - f.DetailSplitter.Panel1.ClientSize.Width * f.ValueScrollBar.Value / 100 + (slot - 1) * (56 + 40) + 28
+        Dim width As Integer = CType(Field(f, "StatusLabel"), Label).Width
+        Dim x As Integer = 100 - f.DetailSplitter.Panel1.ClientSize.Width * f.ValueScrollBar.Value / 100 + (slot - 1) * (width + 40) + width / 2
         Return New Drawing.Point(x, 20 + 30 + numberHeight / 2)
     End Function
 

@@ -151,16 +151,15 @@ Friend Module StandIn
             Thread.Sleep(timeOut)
             Return False
         End If
+        Dim answering As Boolean
         SyncLock gate
             If replies.Count = 0 Then Monitor.Wait(gate, 100)
-            Dim packet As Byte()
-            If replies.Count > 0 Then
-                ' A device takes a moment to answer; the program reads its reply only after that.
-                Monitor.Wait(gate, 5)
-                packet = replies.Dequeue()
-            Else
-                packet = StatusPacket()
-            End If
+            answering = replies.Count > 0
+        End SyncLock
+        ' A device takes a moment to answer.
+        If answering Then Thread.Sleep(1)
+        SyncLock gate
+            Dim packet As Byte() = If(replies.Count > 0, replies.Dequeue(), StatusPacket())
             Array.Clear(buf, 0, buf.Length)
             Array.Copy(packet, buf, Math.Min(packet.Length, buf.Length))
         End SyncLock

@@ -1,0 +1,181 @@
+''' <summary>J12, J13, J16, J18 to J21: the jobs that talk to the stand-in instrument.</summary>
+Public Class InstrumentTests
+
+    ''' <summary>A window with valves 1, 2 and 3 and a step of each, as a user builds it.</summary>
+    Friend Shared Function ThreeSteps(Optional milliseconds As Integer = 100) As ValveSequenceForm
+        Fresh()
+        Dim f = NewSequence()
+        OnUi(Sub()
+                 For v = 1 To 3
+                     AddValve(f, v, "Solution " & v)
+                 Next
+                 For slot = 1 To 3
+                     ClickValve(f, slot)
+                     f.StepGrid.Rows(slot - 1).Cells("colTime").Value = CStr(milliseconds)
+                 Next
+             End Sub)
+        Return f
+    End Function
+
+    Friend Shared Function Download() As List(Of String)
+        Return Messages(Sub() Handler(Main, "lblDownload_Click", Main.lblDownload, EventArgs.Empty))
+    End Function
+
+    <Fact>
+    Public Sub J12_Download_SendsTheStepsAndEnablesRun()
+        ThreeSteps()
+        Dim mark = Sent().Count
+        Assert.Empty(Download())
+        Assert.True(WaitFor(Function() Main.lblRun.Enabled))
+        Dim packets = SentSince(mark)
+        Dim header = packets.Single(Function(p) p.Length = 16 AndAlso p(0) = 7)
+        Assert.Equal({3, 0, 1, 3}, {CInt(header(1)), CInt(header(2)), CInt(header(5)), CInt(header(6))})
+        Dim steps = packets.Where(Function(p) p.Length = 17).ToList()
+        Assert.Equal({0, 0, 0, &HFF}, steps.Select(Function(p) CInt(p(16))))
+        ' Valves 1, 2, 3 are bits &H2, &H8, &H1 of byte 1; 100 ms in bytes 10 to 13.
+        Assert.Equal({2, 8, 1}, steps.Take(3).Select(Function(p) CInt(p(1))))
+        Assert.All(steps.Take(3), Sub(p) Assert.Equal({100, 0, 0, 0}, p.Skip(10).Take(4).Select(Function(b) CInt(b))))
+        Assert.All(steps.Take(3), Sub(p) Assert.Equal(p.Take(15).Aggregate(CByte(0), Function(x, b) x Xor b), p(15)))
+
+        ' With no instrument the download says so.
+        Dim device = USB.myDev
+        USB.myDev = Nothing
+        Try
+            Assert.Contains("No device is detected. Please check device USB and power cables.", Download())
+        Finally
+            USB.myDev = device
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J13_Run_HighlightsEachStepStopsAndReturns()
+        Dim f = ThreeSteps(400)
+        Download()
+        Assert.True(WaitFor(Function() Main.lblRun.Enabled))
+        OnUi(Sub() Handler(Main, "lblRun_Click", Main.lblRun, EventArgs.Empty))
+        For Each stepNumber In {1, 2, 3}
+            Assert.True(WaitFor(Function() USB.currentStep = stepNumber AndAlso f.StepGrid.Rows(stepNumber - 1).DefaultCellStyle.BackColor = Drawing.Color.LightBlue AndAlso Main.lblStep.Text = CStr(stepNumber)), "step " & stepNumber)
+        Next
+        Assert.True(WaitFor(Function() CStr(Main.lblRun.Tag) = "pause" AndAlso USB.currentStep = 0))
+
+        ' Stop proposes the next start step; Download then starts there.
+        OnUi(Sub() Handler(Main, "lblRun_Click", Main.lblRun, EventArgs.Empty))
+        Assert.True(WaitFor(Function() USB.currentStep = 1))
+        OnUi(Sub() Handler(Main, "lblStop_Click", Main.lblStop, EventArgs.Empty))
+        Assert.Equal({"True", "1"}, OnUi(Function() {CStr(Main.TxtStartStep.Visible), Main.TxtStartStep.Text}))
+        OnUi(Sub() Main.TxtStartStep.Text = "2")
+        Dim mark = Sent().Count
+        Download()
+        Assert.Equal(2, SentSince(mark).First(Function(p) p(0) = 7)(5))
+        Assert.Equal("START", OnUi(Function() CStr(f.StepGrid.Rows(1).Cells("colStep").Tag)))
+        Assert.True(WaitFor(Function() Main.lblRun.Enabled))
+
+        ' Return sends the instrument back to step 1.
+        mark = Sent().Count
+        OnUi(Sub() Handler(Main, "lblReturn_Click", Main.lblReturn, EventArgs.Empty))
+        Assert.Contains(SentSince(mark), Function(p) p(0) = 8)
+        Assert.Equal("pause", OnUi(Function() CStr(Main.lblRun.Tag)))
+    End Sub
+
+    <Fact>
+    Public Sub J16_Record_AddsTimedStepsAndProjectAddsTheirValves()
+        Fresh()
+        Dim f = NewSequence()
+        OnUi(Sub()
+                 AddValve(f, 6, "Buffer")
+                 Main.cmdRecord.PerformClick()
+             End Sub)
+        Assert.Equal({"ON", "Record ON"}, OnUi(Function() {CStr(Main.cmdRecord.Tag), Main.cmdRecord.ToolTipText}))
+        OnUi(Sub() Handler(Main, "cmdValve_MouseDown", Main.ValveButton16, Mouse()))
+        Threading.Thread.Sleep(300)
+        OnUi(Sub() Handler(Main, "cmdValve_MouseDown", Main.ValveButton16, Mouse()))
+        Assert.Equal({"6", "Buffer"}, OnUi(Function() {CStr(f.StepGrid.Rows(0).Cells("colValve").Value), CStr(f.StepGrid.Rows(0).Cells("colSolution").Value)}))
+        Assert.InRange(OnUi(Function() CInt(f.StepGrid.Rows(0).Cells("colTime").Value)), 250, 2000)
+        Assert.True(OnUi(Function() Main.mnuProject.Available))
+        OnUi(Sub()
+                 Main.cmdRecord.PerformClick()
+                 f.valves(0).Number = 0
+                 Main.mnuProject.PerformClick()
+             End Sub)
+        Assert.Equal("OFF", OnUi(Function() CStr(Main.cmdRecord.Tag)))
+        Assert.Equal({1, 6}, OnUi(Function() {f.valves(0).Number, f.valves(1).Number}))
+    End Sub
+
+    <Fact>
+    Public Sub J18_J19_SerialNumber_IsSentWithOkAndShownByAbout()
+        Fresh()
+        Dim mark = Sent().Count
+        OnUi(Sub() Handler(Main, "Form1_KeyDown", Main, Key(Keys.F8 Or Keys.Control Or Keys.Alt)))
+        Assert.Equal({"True", "True", USB.serialNumber}, OnUi(Function() {CStr(Main.txtSN.Visible), CStr(Main.cmdOK.Visible), Main.txtSN.Text}))
+        OnUi(Sub()
+                 Main.txtSN.Text = "SN12345678"
+                 Main.cmdOK.PerformClick()
+             End Sub)
+        Dim packet = SentSince(mark).Single(Function(p) p(0) = 11)
+        Assert.Equal("SN12345678", Text.Encoding.ASCII.GetString(packet, 1, 10))
+        Assert.False(OnUi(Function() Main.txtSN.Visible))
+
+        OnUi(Sub() Main.AboutToolStripMenuItem.PerformClick())
+        Dim about = OnUi(Function() Application.OpenForms.OfType(Of frmAbout)().Single())
+        ' Version and licensee come from the application's information (under the test runner, the runner's).
+        Dim info = OnUi(Function() OctaflowII64.My.MyProject.Application.Info)
+        Assert.Equal({"OctaflowIIx64 Version " & info.Version.ToString(), "Licensee: " & info.CompanyName, "Device SN: SN12345678"}, OnUi(Function() {about.Label1.Text, about.Label3.Text, about.Label4.Text}))
+        OnUi(Sub() about.cmdOK.PerformClick())
+    End Sub
+
+    ''' <summary>A firmware file in the layout upgradeFirmware reads: records of 141 characters.</summary>
+    Private Shared Function FirmwareFile() As String
+        Dim text As New Text.StringBuilder()
+        For record = 0 To 236
+            text.Append(":" & New String("0"c, 8))
+            For i = 0 To 63
+                text.Append(((record * 7 + i) Mod 256).ToString("X2"))
+            Next
+            text.Append("00" & vbCrLf)
+        Next
+        Return TempFile(".hex", text.ToString())
+    End Function
+
+    <Fact>
+    Public Sub J20_FirmwareUpgrade_RunsTheBlockExchangeToTheEnd()
+        Fresh()
+        Dim hex = FirmwareFile()
+        Dim mark = Sent().Count
+        Dim seen = Messages(Sub() Main.mnuUF.PerformClick(), DialogResult.Yes, hex)
+        Assert.Single(seen)
+        Dim progress = OnUi(Function() Application.OpenForms.OfType(Of frmMsgBox)().Single())
+        Assert.True(WaitFor(Function() progress.Label1.Text = "Firmware has been successfully upgraded.", 120))
+        Dim blocks = SentSince(mark).Where(Function(p) p.Length = 64).ToList()
+        Assert.Equal(146, blocks.Count)
+        ' Block 0 holds row 0 of the file: bytes 91 * 7 + i.
+        Assert.Equal(CByte(91 * 7 Mod 256), blocks(0)(0))
+        Assert.Equal({&HC3, &H6B}, SentSince(mark).Last().Select(Function(b) CInt(b)))
+        OnUi(Sub() progress.cmdOK.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub J21_Plug_TakesUpAndLetsGoOfTheInstrumentAndReportsSilence()
+        Fresh()
+        File.Delete(Attached)
+        Assert.True(WaitFor(Function() USB.USBThread Is Nothing, 5))
+        Dim mark = Sent().Count
+        File.WriteAllText(Attached, "")
+        Assert.True(WaitFor(Function() USB.USBThread IsNot Nothing AndAlso USB.USBThread.IsAlive, 5))
+        Assert.Contains(SentSince(mark), Function(p) p.Length = 2 AndAlso p(0) = &H7B AndAlso p(1) = &HC4)
+
+        Dim silent = Path.Combine(StandIn, "silent")
+        File.WriteAllText(silent, "")
+        Try
+            Dim seen As New List(Of String)
+            Dim until = Now.AddSeconds(10)
+            Do Until seen.Count > 0 OrElse Now > until
+                Threading.Thread.Sleep(100)
+                CloseMessageBoxes(seen)
+            Loop
+            Assert.Equal({"Device Lost Responding. Power off the Device and Power on to Restart the Device and then Click OK"}, seen)
+        Finally
+            File.Delete(silent)
+        End Try
+        Assert.True(WaitFor(Function() USB.msgEN, 5))
+    End Sub
+End Class
