@@ -37,13 +37,19 @@ Public Class InstrumentTests
         Assert.All(steps.Take(3), Sub(p) Assert.Equal({100, 0, 0, 0}, p.Skip(10).Take(4).Select(Function(b) CInt(b))))
         Assert.All(steps.Take(3), Sub(p) Assert.Equal(p.Take(15).Aggregate(CByte(0), Function(x, b) x Xor b), p(15)))
 
-        ' With no instrument the download says so.
+        ' With no instrument (unplugged, as at a start without one) the download says so.
+        File.Delete(Attached)
+        Assert.True(WaitFor(Function() USB.USBThread Is Nothing, 5))
         Dim device = USB.myDev
         USB.myDev = Nothing
         Try
             Assert.Contains("No device is detected. Please check device USB and power cables.", Download())
         Finally
             USB.myDev = device
+            ' The failed download left the reader waiting for acknowledgements.
+            GetType(Form1).Assembly.GetType("OctaflowII64.USB").GetField("downloadStepCount", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, -1)
+            File.WriteAllText(Attached, "")
+            Assert.True(WaitFor(Function() USB.USBThread IsNot Nothing, 5))
         End Try
     End Sub
 

@@ -22,4 +22,115 @@ Public Class MainWindowTests
         Assert.Equal("Octaflow - Untitled", OnUi(Function() f.Text))
         Assert.Same(f, OnUi(Function() Main.ActiveMdiChild))
     End Sub
+
+    Private Shared Sub NodeClick(node As TreeNode, button As MouseButtons)
+        Handler(Main, "tvSL_NodeMouseClick", Main.tvSL, New TreeNodeMouseClickEventArgs(node, button, 1, 0, 0))
+        Main.cmsSL.Close()
+    End Sub
+
+    ''' <summary>Ends a label edit that the program began and gives the node the typed name.</summary>
+    Private Shared Sub Typed(node As TreeNode, text As String)
+        Assert.True(node.IsEditing)
+        node.EndEdit(True)
+        node.Text = text
+    End Sub
+
+    <Fact>
+    Public Sub J6_SolutionLibrary_AddRenameDeleteAndShow()
+        Fresh()
+        OnUi(Sub()
+                 Dim groupA = Main.tvSL.Nodes(0)
+                 NodeClick(groupA, MouseButtons.Right)
+                 Assert.True(Main.mnuAS.Available And Not Main.mnuDS.Available)
+                 Main.mnuAS.PerformClick()
+                 Dim solution = groupA.LastNode
+                 Assert.Equal("solution", solution.Tag)
+                 Typed(solution, "Saline")
+                 NodeClick(solution, MouseButtons.Right)
+                 Assert.Equal("Rename Solution", Main.mnuRS.Text)
+                 Main.mnuRS.PerformClick()
+                 Typed(solution, "Saline 2")
+                 ' A right click on the empty tree adds a top-level group.
+                 Handler(Main, "tvSL_MouseUp", Main.tvSL, Mouse(MouseButtons.Right))
+                 Main.cmsSL.Close()
+                 Main.mnuAG.PerformClick()
+                 Dim groupD = Main.tvSL.Nodes(Main.tvSL.Nodes.Count - 1)
+                 Assert.Equal("group", groupD.Tag)
+                 Typed(groupD, "Group D")
+                 Assert.Equal({"Solution Group A", "Solution Group B", "Solution Group C", "Group D"}, Main.tvSL.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                 Assert.Equal("Saline 2", groupA.Nodes(0).Text)
+                 NodeClick(solution, MouseButtons.Right)
+                 Main.mnuDS.PerformClick()
+                 Assert.Equal(0, groupA.Nodes.Count)
+                 Main.tvSL.Tag = ""
+             End Sub)
+        Dim seen = Messages(Sub()
+                                NodeClick(Main.tvSL.Nodes(3), MouseButtons.Right)
+                                Main.mnuDG.PerformClick()
+                            End Sub, DialogResult.Yes)
+        Assert.Equal({"Are you sure you want to remove this folder and all associated solutions from the library?"}, seen)
+        Assert.Equal(3, OnUi(Function() Main.tvSL.Nodes.Count))
+        OnUi(Sub() Main.cmdSL.PerformClick())
+        Assert.Equal({"closed", "False"}, OnUi(Function() {CStr(Main.cmdSL.Tag), CStr(Main.pnlSL.Visible)}))
+        OnUi(Sub() Main.cmdSL.PerformClick())
+        Assert.Equal({"open", "True"}, OnUi(Function() {CStr(Main.cmdSL.Tag), CStr(Main.pnlSL.Visible)}))
+    End Sub
+
+    <Fact>
+    Public Sub SolutionLibrary_IsWrittenOnCloseAndReadOnStart()
+        Dim nodes = OnUi(Function()
+                             Dim nested = Main.tvSL.Nodes(1).Nodes.Add("", "Buffer: pH 7")
+                             nested.Tag = "solution"
+                             nested.Nodes.Add("", "Inner").Tag = "group"
+                             Handler(Main, "Form1_FormClosing", Main, New FormClosingEventArgs(CloseReason.None, False))
+                             Main.tvSL.Nodes.Clear()
+                             Handler(Main, "initializeSolutionLibrary")
+                             Dim all As New List(Of TreeNode)
+                             Dim walk As Action(Of TreeNodeCollection) = Sub(c)
+                                                                             For Each n As TreeNode In c
+                                                                                 all.Add(n)
+                                                                                 walk(n.Nodes)
+                                                                             Next
+                                                                         End Sub
+                             walk(Main.tvSL.Nodes)
+                             Dim read = all.Select(Function(n) n.Level & ":" & n.Text & ":" & n.Tag & ":" & n.ImageIndex).ToArray()
+                             Main.tvSL.Nodes(1).Nodes.Clear()
+                             Return read
+                         End Function)
+        Assert.Equal({"0:Solution Group A:group:0", "0:Solution Group B:group:0", "1:Buffer: pH 7:solution:2", "2:Inner:group:0", "0:Solution Group C:group:0"}, nodes)
+    End Sub
+
+    <Fact>
+    Public Sub J17_Settings_ShowsAndSavesTheDefaults()
+        OnUi(Sub() Main.mnuSettings.PerformClick())
+        Dim settings = OnUi(Function() Application.OpenForms.OfType(Of frmSettings)().Single())
+        Assert.Equal({"PSI", "Milliseconds", "0.00", "12", "12", "5", "1000", "False"}, OnUi(Function() {settings.cmbPressure.Text, settings.cmbTime.Text, settings.txtPress.Text, settings.txtHV.Text, settings.txtSV.Text, settings.txtST.Text, settings.txtFT.Text, CStr(settings.chkDM.Checked)}))
+        OnUi(Sub()
+                 settings.cmbTime.Text = "Seconds"
+                 settings.txtSV.Text = "15"
+                 settings.txtPress.Text = "2.5"
+                 settings.cmdSave.PerformClick()
+             End Sub)
+        Assert.False(OnUi(Function() settings.Visible))
+        Assert.Equal({"SEC", "15", "2.5"}, {OctaflowII64.My.Settings.setTimeUnits, CStr(OctaflowII64.My.Settings.setSpikeVolt), CStr(OctaflowII64.My.Settings.setPressure)})
+        OctaflowII64.My.Settings.setTimeUnits = "MS"
+        OctaflowII64.My.Settings.setSpikeVolt = 12
+        OctaflowII64.My.Settings.setPressure = 0
+    End Sub
+End Class
+
+''' <summary>J22: runs last, since File > Exit ends the program.</summary>
+Public Class ExitTests
+
+    <Fact>
+    Public Sub J22_Exit_SendsTheStopCommandAndWritesTheLibrary()
+        Fresh()
+        OnUi(Sub() Main.tvSL.Nodes.Add("", "Written on exit").Tag = "group")
+        Dim mark = Sent().Count
+        Dim program = OnUi(Function() Threading.Thread.CurrentThread)
+        Main.BeginInvoke(Sub() Main.mnuExit.PerformClick())
+        Assert.True(program.Join(20000))
+        Assert.Contains(SentSince(mark), Function(p) p(0) = 8 AndAlso (p(1) And 8) = 0)
+        Assert.Contains("0:Written on exit:group", File.ReadAllLines(LibraryFile).Select(Function(l) l.Trim()))
+    End Sub
 End Class

@@ -125,10 +125,10 @@ Public Class ManualTests
         Dim count = CInt(Int(35.0528 * (knob + 0.12) - 6.24004))
         Assert.Contains(SentSince(mark), Function(p) p(0) = 3 AndAlso p(1) + 256 * p(2) = count)
         ' The reading follows the set point, then the calibration offset.
-        Assert.True(WaitFor(Function() Math.Abs(Val(Main.lblPress.Text) - knob) < 0.1))
+        Assert.True(WaitFor(Function() Math.Abs(Val(Main.lblPress.Text) - knob) < 0.1), OnUi(Function() Main.lblPress.Text & " for " & knob))
         OnUi(Sub() Main.nudCalSensor.Value = 35)
         Assert.Equal(35, OctaflowII64.My.Settings.setPOffset)
-        Assert.True(WaitFor(Function() Math.Abs(Val(Main.lblPress.Text) - knob - 1.0) < 0.1))
+        Assert.True(WaitFor(Function() Math.Abs(Val(Main.lblPress.Text) - knob - 1.0) < 0.1), OnUi(Function() Main.lblPress.Text & " for " & knob))
         OnUi(Sub() Main.nudCalSensor.Value = 0)
         ' The unit cycles PSI, mmHg, mbar, kPa and converts the set point.
         OnUi(Sub() Main.P1Button.PerformClick())

@@ -84,7 +84,7 @@ Friend Module Program
                  Dim closer As New Windows.Forms.Timer With {.Interval = 50}
                  AddHandler closer.Tick, Sub()
                                              CloseMessageBoxes(seen, answer)
-                                             If file IsNot Nothing Then AcceptFileDialog(file)
+                                             If file IsNot Nothing AndAlso AcceptFileDialog(file) Then file = Nothing
                                          End Sub
                  closer.Start()
                  Try
@@ -109,16 +109,20 @@ Friend Module Program
     End Sub
 
     ''' <summary>Types the file name into an open Open or Save dialog and presses its button.</summary>
-    Private Sub AcceptFileDialog(file As String)
-        If Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "DialogForm" AndAlso f.Visible) Then Exit Sub
+    Private Function AcceptFileDialog(file As String) As Boolean
+        If Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "DialogForm" AndAlso f.Visible) Then Return False
         For Each dialog As FileDialog In {Main.OpenDialog, Main.SaveDialog}
             Dim box = CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Control)
             If box IsNot Nothing AndAlso box.FindForm() IsNot Nothing AndAlso box.FindForm().Visible Then
                 box.Text = file
-                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {Nothing, EventArgs.Empty})
+                ' Pressed outside this tick, so that the closer can still close what FileOk shows.
+                Dim target = dialog
+                Main.BeginInvoke(Sub() GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {Nothing, EventArgs.Empty}))
+                Return True
             End If
         Next
-    End Sub
+        Return False
+    End Function
 
     ''' <summary>Calls a handler of the program by name, for controls that have no click of their own.</summary>
     Friend Function Handler(target As Object, name As String, ParamArray args As Object()) As Object
