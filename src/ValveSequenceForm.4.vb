@@ -265,8 +265,8 @@ Partial Public Class ValveSequenceForm
     End Sub
 
     Private Sub dgv1_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid.CellContentClick
-        ' A new button cell replaces the clicked one so that the text and colours are set
-        ' together.
+        ' The clicked cell takes the text and colours of a new button cell. (Given to the Cells
+        ' indexer, the cell itself would be inserted beside the old one under Mono.)
         Dim btn As New DataGridViewButtonCell
         btn.FlatStyle = FlatStyle.Flat
 
@@ -279,12 +279,14 @@ Partial Public Class ValveSequenceForm
                         btn.Value = "ON"
                         btn.Style.BackColor = Color.LimeGreen
                         btn.Style.ForeColor = Color.White
-                        StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex) = btn
+                        StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = btn.Value
+                        StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Style = btn.Style
                     Else
                         btn.Value = "OFF"
                         btn.Style.BackColor = Color.White
                         btn.Style.ForeColor = Color.Black
-                        StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex) = btn
+                        StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = btn.Value
+                        StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Style = btn.Style
                     End If
 
                 Case StepGrid.Columns("colFLUSH").Index
@@ -294,12 +296,14 @@ Partial Public Class ValveSequenceForm
                             btn.Value = "ON"
                             btn.Style.BackColor = Color.LimeGreen
                             btn.Style.ForeColor = Color.White
-                            StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex) = btn
+                            StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = btn.Value
+                            StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Style = btn.Style
                         Else
                             btn.Value = "OFF"
                             btn.Style.BackColor = Color.White
                             btn.Style.ForeColor = Color.Black
-                            StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex) = btn
+                            StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = btn.Value
+                            StepGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Style = btn.Style
                         End If
                     End If
 
