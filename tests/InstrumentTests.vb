@@ -185,3 +185,25 @@ Public Class InstrumentTests
         Assert.True(WaitFor(Function() USB.msgEN, 5))
     End Sub
 End Class
+
+''' <summary>The download handshake: Run is enabled only when every step came back as sent.</summary>
+Public Class HandshakeTests
+
+    <Fact>
+    Public Sub DownloadHandshake_EnablesRunOnlyWhenEveryEchoMatches()
+        InstrumentTests.ThreeSteps()
+        Dim garbled = Path.Combine(StandIn, "garbled")
+        File.WriteAllText(garbled, "")
+        Try
+            Dim mark = Sent().Count
+            InstrumentTests.Download()
+            Assert.True(WaitFor(Function() SentSince(mark).Any(Function(p) p.Length = 17 AndAlso p(16) = &HFF)))
+            Threading.Thread.Sleep(500)
+            Assert.False(OnUi(Function() Main.lblRun.Enabled))
+        Finally
+            File.Delete(garbled)
+        End Try
+        InstrumentTests.Download()
+        Assert.True(WaitFor(Function() Main.lblRun.Enabled))
+    End Sub
+End Class

@@ -4,7 +4,8 @@
 ' The stand-in is there only while the environment variable OCTAFLOW_STANDIN names a folder that
 ' holds a file named "attached"; without it no device is listed. Each OUT transfer adds a line of
 ' hex bytes to "sent.log" in that folder. While a file named "silent" is there as well, the
-' instrument takes OUT transfers but answers no IN transfer. Its answers are computed from what
+' instrument takes OUT transfers but answers no IN transfer; while a file named "garbled" is there,
+' it echoes downloaded steps with their byte 1 inverted. Its answers are computed from what
 ' the program sends: status, download echoes, the run of the downloaded steps, the serial number
 ' and the firmware block exchange.
 
@@ -195,6 +196,7 @@ Friend Module StandIn
                 Dim echo(14) As Byte
                 echo(0) = &H20
                 Array.Copy(p, 1, echo, 1, 14)
+                If File.Exists(Path.Combine(Folder, "garbled")) Then echo(1) = CByte(echo(1) Xor &HFF)
                 Reply(echo)
             End If
             Return
