@@ -17,7 +17,7 @@ Partial Public Class ValveSequenceForm
         End If
 
         _psGraphics.FillRectangle(_gradientBrush, 0, 0, _psBitmap.Width, _psBitmap.Height)
-        If valves(0) Is Nothing Then Exit Sub
+        Dim count As Integer = If(valves(0) Is Nothing, 0, valves(0).Number)
 
         Dim runningValve As Integer = -1
         If USB.currentStep > 0 And USB.currentStep < StepGrid.RowCount Then runningValve = Val(StepGrid.Rows(USB.currentStep - 1).Cells("colValve").Value)
@@ -27,7 +27,7 @@ Partial Public Class ValveSequenceForm
         Dim valveX As Integer
         Dim centre As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
         vnPOS = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100
-        For i = 1 To valves(0).Number
+        For i = 1 To count
             Select Case valves(i).Syringe
                 Case 5, 10, 20, 30, 60
                     valveX = vnPOS + StatusLabel.Width / 2
@@ -50,10 +50,7 @@ Partial Public Class ValveSequenceForm
     ''' solution that addValve gives the valve once Enter is pressed (txtVNum_KeyDown).
     ''' </summary>
     Sub drawValve(solution As String)
-        Dim next0 As Integer = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100
-        For i = 1 To valves(0).Number
-            next0 += StatusLabel.Width + vnSPACE
-        Next
+        Dim next0 As Integer = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100 + valves(0).Number * (StatusLabel.Width + vnSPACE)
         ValveNumberBox.Tag = solution
         ValveNumberBox.Left = next0 + (StatusLabel.Width - ValveNumberBox.Width) / 2
         ValveNumberBox.Top = vnTOP + 30

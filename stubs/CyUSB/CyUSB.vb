@@ -239,10 +239,8 @@ Friend Module StandIn
 
     ''' <summary>Called under the gate. Setting bit &amp;H8 starts the kept steps, clearing it pauses them.</summary>
     Private Sub SetRunning(newStatus As Byte)
-        Dim wasRunning As Boolean = (status0 And &H8) <> 0
         status0 = newStatus
-        If (newStatus And &H8) = 0 OrElse (wasRunning AndAlso runner IsNot Nothing AndAlso runner.IsAlive) Then Return
-        If runner IsNot Nothing AndAlso runner.IsAlive Then Return
+        If (newStatus And &H8) = 0 OrElse (runner IsNot Nothing AndAlso runner.IsAlive) Then Return
         runGeneration += 1
         Dim generation As Integer = runGeneration
         runner = New Thread(Sub() RunSteps(generation))
