@@ -126,11 +126,20 @@ Public Class ExitTests
     Public Sub J22_Exit_SendsTheStopCommandAndWritesTheLibrary()
         Fresh()
         OnUi(Sub() Main.tvSL.Nodes.Add("", "Written on exit").Tag = "group")
+        OctaflowII64.My.Settings.setFlushTime = 1234
         Dim mark = Sent().Count
         Dim program = OnUi(Function() Threading.Thread.CurrentThread)
         Main.BeginInvoke(Sub() Main.mnuExit.PerformClick())
         Assert.True(program.Join(20000))
         Assert.Contains(SentSince(mark), Function(p) p(0) = 8 AndAlso (p(1) And 8) = 0)
         Assert.Contains("0:Written on exit:group", File.ReadAllLines(LibraryFile).Select(Function(l) l.Trim()))
+        ' The settings were saved as the program ended.
+        OctaflowII64.My.Settings.Reload()
+        Try
+            Assert.Equal(1234, OctaflowII64.My.Settings.setFlushTime)
+        Finally
+            OctaflowII64.My.Settings.setFlushTime = 1000
+            OctaflowII64.My.Settings.Save()
+        End Try
     End Sub
 End Class
