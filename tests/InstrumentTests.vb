@@ -66,8 +66,12 @@ Public Class InstrumentTests
 
         ' Stop proposes the next start step; Download then starts there.
         OnUi(Sub() Handler(Main, "lblRun_Click", Main.lblRun, EventArgs.Empty))
-        Assert.True(WaitFor(Function() USB.currentStep = 1))
-        OnUi(Sub() Handler(Main, "lblStop_Click", Main.lblStop, EventArgs.Empty))
+        ' Stop is clicked as soon as step 1 is seen running, before the step can change.
+        Assert.True(WaitFor(Function()
+                                If USB.currentStep <> 1 Then Return False
+                                Handler(Main, "lblStop_Click", Main.lblStop, EventArgs.Empty)
+                                Return True
+                            End Function))
         Assert.Equal({"True", "1"}, OnUi(Function() {CStr(Main.TxtStartStep.Visible), Main.TxtStartStep.Text}))
         OnUi(Sub() Main.TxtStartStep.Text = "2")
         Dim mark = Sent().Count
@@ -121,12 +125,20 @@ Public Class InstrumentTests
         Assert.Equal("SN12345678", Text.Encoding.ASCII.GetString(packet, 1, 10))
         Assert.False(OnUi(Function() Main.txtSN.Visible))
 
-        OnUi(Sub() Main.AboutToolStripMenuItem.PerformClick())
-        Dim about = OnUi(Function() Application.OpenForms.OfType(Of frmAbout)().Single())
+        ' About waits only a moment for the reply to command 10 and otherwise shows the serial number
+        ' read before, so a later look shows the reply to an earlier one.
+        Dim shown As String() = Nothing
+        For look = 1 To 5
+            OnUi(Sub() Main.AboutToolStripMenuItem.PerformClick())
+            Dim about = OnUi(Function() Application.OpenForms.OfType(Of frmAbout)().Single())
+            shown = OnUi(Function() {about.Label1.Text, about.Label3.Text, about.Label4.Text})
+            OnUi(Sub() about.cmdOK.PerformClick())
+            If shown(2) = "Device SN: SN12345678" Then Exit For
+            Threading.Thread.Sleep(300)
+        Next
         ' Version and licensee come from the application's information (under the test runner, the runner's).
         Dim info = OnUi(Function() OctaflowII64.My.MyProject.Application.Info)
-        Assert.Equal({"OctaflowIIx64 Version " & info.Version.ToString(), "Licensee: " & info.CompanyName, "Device SN: SN12345678"}, OnUi(Function() {about.Label1.Text, about.Label3.Text, about.Label4.Text}))
-        OnUi(Sub() about.cmdOK.PerformClick())
+        Assert.Equal({"OctaflowIIx64 Version " & info.Version.ToString(), "Licensee: " & info.CompanyName, "Device SN: SN12345678"}, shown)
     End Sub
 
     ''' <summary>A firmware file in the layout upgradeFirmware reads: records of 141 characters.</summary>
@@ -150,7 +162,7 @@ Public Class InstrumentTests
         Dim seen = Messages(Sub() Main.mnuUF.PerformClick(), DialogResult.Yes, hex)
         Assert.Single(seen)
         Dim progress = OnUi(Function() Application.OpenForms.OfType(Of frmMsgBox)().Single())
-        Assert.True(WaitFor(Function() progress.Label1.Text = "Firmware has been successfully upgraded.", 120))
+        Assert.True(WaitFor(Function() progress.Label1.Text = "Firmware has been successfully upgraded.", 60))
         Dim blocks = SentSince(mark).Where(Function(p) p.Length = 64).ToList()
         Assert.Equal(146, blocks.Count)
         ' Block 0 holds row 0 of the file: bytes 91 * 7 + i.

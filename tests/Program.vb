@@ -187,7 +187,15 @@ Friend Module Program
     Friend Function Sent() As List(Of Byte())
         Dim log As String = Path.Combine(StandIn, "sent.log")
         If Not File.Exists(log) Then Return New List(Of Byte())
-        Return File.ReadAllLines(log).Where(Function(l) l <> "").Select(Function(l) l.Split(" "c).Select(Function(h) Convert.ToByte(h, 16)).ToArray()).ToList()
+        ' Read with writing shared: under Mono a read that denies it makes the stand-in's append, and so
+        ' the program's transfer, throw, which ends the program's reader thread.
+        Dim text As String
+        Using stream As New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite), reader As New StreamReader(stream)
+            text = reader.ReadToEnd()
+        End Using
+        ' A line still being appended is left for the next read.
+        Dim lines = text.Split(CChar(vbLf))
+        Return lines.Take(lines.Length - 1).Where(Function(l) l <> "").Select(Function(l) l.Split(" "c).Select(Function(h) Convert.ToByte(h, 16)).ToArray()).ToList()
     End Function
 
     ''' <summary>The packets sent since Sent().Count was <paramref name="mark"/>.</summary>
