@@ -313,7 +313,7 @@ Partial Public Class Form1
             x2 = USB.bufferOUT(i)
 
             For j = 0 To 7
-                onCount = onCount + (x2 Mod 2)
+                valveCount = valveCount + (x2 Mod 2)
                 x2 = Int(x2 / 2)
             Next
         Next

@@ -611,7 +611,9 @@ Partial Public Class Form1
 
         pressUnits = My.Settings.setPressUnits
         timeUnits = My.Settings.setTimeUnits
-        TxtPressSet.Text = Str(My.Settings.setPressure)
+        ' setPressure is kept in PSI and is shown in the stored unit, as the settings dialog shows it.
+        TxtPressSet.Text = Format(convertPress(My.Settings.setPressure, "PSI", pressUnits), "#0.00")
+        nudCalSensor.Value = My.Settings.setPOffset
         lbl6.Text = "(" + pressUnits + ")"
         Label3.Text = timeUnits
 
@@ -638,6 +640,7 @@ Partial Public Class Form1
             ' Any failure to open, not only a missing file, overwrites the file with three
             ' top-level groups, which is then opened below.
             fs = System.IO.File.OpenText(Application.UserAppDataPath + "\SL.xml")
+            fs.Close()
         Catch
             Dim fw As TextWriter = System.IO.File.CreateText(Application.UserAppDataPath + "\SL.xml")
             fw.WriteLine("3")                        ' create standard set of groups
@@ -706,7 +709,7 @@ Partial Public Class Form1
             If ActiveMdiChild Is Nothing Then
             Else
                 If e.Node.Tag = "solution" Then
-                    Dim frmMC As New ValveSequenceForm
+                    Dim frmMC As ValveSequenceForm
                     ' CType throws if the active child is not a ValveSequenceForm.
                     frmMC = CType(Me.ActiveMdiChild, ValveSequenceForm)
                     If frmMC.ValveNumberBox.Visible Then

@@ -96,7 +96,7 @@ Partial Public Class Form1
         'redraw the sequence picturebox of the active MDI child
 
         Try
-            Dim f As New ValveSequenceForm
+            Dim f As ValveSequenceForm
             ' This fails when there is no active child or it is not a ValveSequenceForm. The empty
             ' Catch lets the panel toggle anyway, just without a redraw.
             f = ActiveMdiChild
@@ -431,7 +431,7 @@ Partial Public Class Form1
 
     Private Sub saveProject(fn As String)
         Dim File As TextWriter
-        Dim X As New ValveSequenceForm
+        Dim X As ValveSequenceForm
 
         X = ActiveMdiChild
         Try
@@ -499,7 +499,7 @@ Partial Public Class Form1
 
             ' The notes must stay the final field, because the reader takes everything to the end
             ' of the file as notes.
-            File.WriteLine(X.rtbNotes.Text)
+            File.Write(X.rtbNotes.Text)
 
             File.Dispose()
             File = Nothing
@@ -531,12 +531,17 @@ Partial Public Class Form1
 
         Dim f As New ValveSequenceForm
 
-        f.MdiParent = Me
-        f.Show()
         f.unitsPress = objReader.ReadLine
         f.unitsTime = objReader.ReadLine
         f.unitsFlow = objReader.ReadLine 'doesn't actually matter in the older files.
         f.tubingSize = My.Settings.setTubingSize
+        ' Shown once its units are known, which its Load puts in the column headers, and before
+        ' the sequence values, which its Load resets.
+        f.MdiParent = Me
+        f.Show()
+        pressUnits = f.unitsPress
+        timeUnits = f.unitsTime
+        lbl6.Text = "(" & f.unitsPress & ")"
 
         f.seqData.StepCount = CInt(objReader.ReadLine)
         f.seqData.LPCount = CInt(objReader.ReadLine)
@@ -702,7 +707,11 @@ Partial Public Class Form1
             If IO.File.ReadLines(OpenDialog.FileName).FirstOrDefault() = "Verx64" Then
                 openProject(OpenDialog.FileName)
             Else
-                convertFile(OpenDialog.FileName)
+                Try
+                    convertFile(OpenDialog.FileName)
+                Catch
+                    MsgBox("File could not be opened. It may be corrupt or an invalid file type.", MsgBoxStyle.Information, "Octaflow")
+                End Try
             End If
         Else
             upgradeFirmware(OpenDialog.FileName)

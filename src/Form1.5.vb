@@ -306,6 +306,8 @@ Partial Public Class Form1
                     UnitsChanged = False
                     frmPMActive.StepGrid.FirstDisplayedScrollingRowIndex = currentStep - 1
                 End If
+                ' Mono's grid does not repaint a row whose style changed.
+                frmPMActive.StepGrid.Invalidate()
 
                 ' The countdown base restarts on every step change, including a change to step 0.
                 startTime = Now

@@ -137,7 +137,7 @@ Partial Public Class Form1
 
     Private Sub Form1_sizechanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         Try
-            Dim childForm As New ValveSequenceForm
+            Dim childForm As ValveSequenceForm
             ' A child that is not a ValveSequenceForm fails this cast, and the Catch ignores it.
             childForm = Me.ActiveMdiChild
             If childForm IsNot Nothing Then
@@ -351,6 +351,9 @@ Partial Public Class Form1
     Private Sub cmdClean_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClean.Click
         ' Entering clean mode reloads the countdown from settings but does not start the timer.
         ' Leaving it closes the valves and stops the timer.
+        ' Both branches reset the display to the configured duration, before the box is shown: under
+        ' Mono a tool-strip text box made visible while empty is not shown.
+        txtClean.Text = Format(My.Settings.setCleanHRS, "#0") & " : " & Format(My.Settings.setCleanMIN, "00") & " : " & Format(My.Settings.setCleanSEC, "00")
         If cmdClean.Tag = "off" Then
 
             cmdClean.Tag = "on"
@@ -372,9 +375,6 @@ Partial Public Class Form1
             txtClean.Visible = False
             Timer1.Enabled = False
         End If
-
-        ' Both branches reset the display to the configured duration.
-        txtClean.Text = Format(My.Settings.setCleanHRS, "#0") & " : " & Format(My.Settings.setCleanMIN, "00") & " : " & Format(My.Settings.setCleanSEC, "00")
 
     End Sub
 

@@ -14,7 +14,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub lblP1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P1Button.Click
 
-        Dim frmPchild As New ValveSequenceForm
+        Dim frmPchild As ValveSequenceForm
         frmPchild = ActiveMdiChild
 
         ' Any exception is swallowed, and whatever was already changed (labels, pressUnits, some
@@ -116,7 +116,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Dim frmPchild As New ValveSequenceForm
+        Dim frmPchild As ValveSequenceForm
         frmPchild = ActiveMdiChild
         If Not frmPchild Is Nothing Then
             If Me.lbl7.Text = "(uL/min)" Then
@@ -132,7 +132,7 @@ Partial Public Class Form1
     End Sub
     Private Sub cmbTS_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Dim frmPchild As New ValveSequenceForm
+        Dim frmPchild As ValveSequenceForm
         frmPchild = ActiveMdiChild
 
     End Sub
@@ -275,7 +275,7 @@ Partial Public Class Form1
     Private Sub lblStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblStop.Click
         Dim step_num As Int32
 
-        Dim frmPchild As New ValveSequenceForm
+        Dim frmPchild As ValveSequenceForm
         frmPchild = ActiveMdiChild
 
         ' Needs an active sequence window, because frmPchild is used without a Nothing check.

@@ -318,6 +318,8 @@ Partial Public Class Form1
                 frmPMActive.MdiParent = Me
                 frmPMActive.Text = "Octaflow - Untitled"
                 frmPMActive.tubingSize = My.Settings.setTubingSize
+                frmPMActive.unitsPress = pressUnits
+                frmPMActive.unitsTime = timeUnits
                 frmPMActive.Show()
             End If
         Else
@@ -329,13 +331,17 @@ Partial Public Class Form1
     End Sub
 
     Private Sub mnuProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProject.Click
-        Dim f2 As New ValveSequenceForm
+        Dim f2 As ValveSequenceForm
         Dim valveByte(32) As Integer
         Dim valveNumber As Integer = 0
         f2 = Me.ActiveMdiChild
         ' Index 0 is never set, and valves 1 to 32 index the array directly. A valve number
         ' outside 0 to 32 throws here.
         Array.Clear(valveByte, 1, 32)
+        ' Valves already in the valve space are not added again.
+        For k As Integer = 1 To f2.valves(0).Number
+            valveByte(f2.valves(k).Number) = 1
+        Next
         For j As Integer = 0 To f2.StepGrid.RowCount - 2
             valveNumber = f2.StepGrid.Rows(j).Cells("colValve").Value
             ' Each valve is added once, in order of first appearance.

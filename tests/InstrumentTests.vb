@@ -56,11 +56,14 @@ Public Class InstrumentTests
     <Fact>
     Public Sub J13_Run_HighlightsEachStepStopsAndReturns()
         Dim f = ThreeSteps(400)
+        ' The steps that the grid painted highlighted.
+        Dim painted As New HashSet(Of Integer)
+        OnUi(Sub() AddHandler f.StepGrid.Paint, Sub() painted.UnionWith(f.StepGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) r.DefaultCellStyle.BackColor = Drawing.Color.LightBlue).Select(Function(r) r.Index + 1)))
         Download()
         Assert.True(WaitFor(Function() Main.lblRun.Enabled))
         OnUi(Sub() Handler(Main, "lblRun_Click", Main.lblRun, EventArgs.Empty))
         For Each stepNumber In {1, 2, 3}
-            Assert.True(WaitFor(Function() USB.currentStep = stepNumber AndAlso f.StepGrid.Rows(stepNumber - 1).DefaultCellStyle.BackColor = Drawing.Color.LightBlue AndAlso Main.lblStep.Text = CStr(stepNumber)), "step " & stepNumber)
+            Assert.True(WaitFor(Function() USB.currentStep = stepNumber AndAlso f.StepGrid.Rows(stepNumber - 1).DefaultCellStyle.BackColor = Drawing.Color.LightBlue AndAlso Main.lblStep.Text = CStr(stepNumber) AndAlso painted.Contains(stepNumber)), "step " & stepNumber)
         Next
         Assert.True(WaitFor(Function() CStr(Main.lblRun.Tag) = "pause" AndAlso USB.currentStep = 0))
 
@@ -72,7 +75,7 @@ Public Class InstrumentTests
                                 Handler(Main, "lblStop_Click", Main.lblStop, EventArgs.Empty)
                                 Return True
                             End Function))
-        Assert.Equal({"True", "1"}, OnUi(Function() {CStr(Main.TxtStartStep.Visible), Main.TxtStartStep.Text}))
+        Assert.Equal({"True", "1", "True"}, OnUi(Function() {CStr(Main.TxtStartStep.Visible), Main.TxtStartStep.Text, CStr(Main.lblDownload.Enabled)}))
         OnUi(Sub() Main.TxtStartStep.Text = "2")
         Dim mark = Sent().Count
         Download()
@@ -90,25 +93,31 @@ Public Class InstrumentTests
     <Fact>
     Public Sub J16_Record_AddsTimedStepsAndProjectAddsTheirValves()
         Fresh()
-        Dim f = NewSequence()
+        ' With no window open, Record opens one in the main window's units.
+        OnUi(Sub() Main.cmdRecord.PerformClick())
+        Dim f = OnUi(Function() CType(Main.ActiveMdiChild, ValveSequenceForm))
+        Assert.Equal({"ON", "Record ON", "PSI", "MS"}, OnUi(Function() {CStr(Main.cmdRecord.Tag), Main.cmdRecord.ToolTipText, f.unitsPress, f.unitsTime}))
         OnUi(Sub()
                  AddValve(f, 6, "Buffer")
-                 Main.cmdRecord.PerformClick()
+                 AddValve(f, 3, "Saline")
              End Sub)
-        Assert.Equal({"ON", "Record ON"}, OnUi(Function() {CStr(Main.cmdRecord.Tag), Main.cmdRecord.ToolTipText}))
-        OnUi(Sub() Handler(Main, "cmdValve_MouseDown", Main.ValveButton16, Mouse()))
-        Threading.Thread.Sleep(300)
-        OnUi(Sub() Handler(Main, "cmdValve_MouseDown", Main.ValveButton16, Mouse()))
-        Assert.Equal({"6", "Buffer"}, OnUi(Function() {CStr(f.StepGrid.Rows(0).Cells("colValve").Value), CStr(f.StepGrid.Rows(0).Cells("colSolution").Value)}))
+        For Each button In {Main.ValveButton16, Main.ValveButton13}
+            OnUi(Sub() Handler(Main, "cmdValve_MouseDown", button, Mouse()))
+            Threading.Thread.Sleep(300)
+            OnUi(Sub() Handler(Main, "cmdValve_MouseDown", button, Mouse()))
+        Next
+        Assert.Equal({"6", "Buffer", "3"}, OnUi(Function() {CStr(f.StepGrid.Rows(0).Cells("colValve").Value), CStr(f.StepGrid.Rows(0).Cells("colSolution").Value), CStr(f.StepGrid.Rows(1).Cells("colValve").Value)}))
         Assert.InRange(OnUi(Function() CInt(f.StepGrid.Rows(0).Cells("colTime").Value)), 250, 2000)
         Assert.True(OnUi(Function() Main.mnuProject.Available))
+        ' One valve leaves the valve space; Project puts it back and leaves the other as it is.
         OnUi(Sub()
                  Main.cmdRecord.PerformClick()
-                 f.valves(0).Number = 0
+                 f.ValveContextMenu.Tag = 1
+                 f.mnuDeleteValve.PerformClick()
                  Main.mnuProject.PerformClick()
              End Sub)
         Assert.Equal("OFF", OnUi(Function() CStr(Main.cmdRecord.Tag)))
-        Assert.Equal({1, 6}, OnUi(Function() {f.valves(0).Number, f.valves(1).Number}))
+        Assert.Equal({3, 6}, OnUi(Function() Enumerable.Range(1, f.valves(0).Number).Select(Function(i) f.valves(i).Number).OrderBy(Function(n) n).ToArray()))
     End Sub
 
     <Fact>

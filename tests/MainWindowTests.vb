@@ -7,8 +7,10 @@ Public Class MainWindowTests
         Assert.True(OnUi(Function() Main.IsMdiContainer AndAlso Main.KeyPreview))
         Assert.Equal({"Solution Group A:group", "Solution Group B:group", "Solution Group C:group"}, groups)
         Assert.True(File.Exists(LibraryFile))
-        Assert.Equal({12.0, 12.0, 5.0, 0.0}, OnUi(Function() {Val(Main.SupplyValveComboBox.Text), Val(Main.HoldValveComboBox.Text), Val(Main.StepComboBox.Text), Val(Main.TxtPressSet.Text)}))
-        Assert.Equal({"(PSI)", "MS"}, OnUi(Function() {Main.lbl6.Text, Main.Label3.Text}))
+        Assert.Equal({12.0, 12.0, 5.0}, OnUi(Function() {Val(Main.SupplyValveComboBox.Text), Val(Main.HoldValveComboBox.Text), Val(Main.StepComboBox.Text)}))
+        Assert.Equal("MS", OnUi(Function() Main.Label3.Text))
+        ' The saved set point is shown in its saved unit, beside the saved calibration.
+        Assert.Equal({"(mbar)", "500.00", "10"}, StartShown)
         ' USB.startUSB took up the instrument with its handshake.
         Assert.Contains(Sent(), Function(p) p.Length = 2 AndAlso p(0) = &H7B AndAlso p(1) = &HC4)
     End Sub
@@ -70,6 +72,15 @@ Public Class MainWindowTests
                             End Sub, DialogResult.Yes)
         Assert.Equal({"Are you sure you want to remove this folder and all associated solutions from the library?"}, seen)
         Assert.Equal(3, OnUi(Function() Main.tvSL.Nodes.Count))
+        ' A library read at a start (a second start, the file already there) is written again at close.
+        OnUi(Sub()
+                 Main.tvSL.Nodes.Clear()
+                 Handler(Main, "initializeSolutionLibrary")
+                 Main.tvSL.Nodes(0).Text = "Renamed A"
+                 Handler(Main, "Form1_FormClosing", Main, New FormClosingEventArgs(CloseReason.None, False))
+                 Main.tvSL.Nodes(0).Text = "Solution Group A"
+             End Sub)
+        Assert.Contains("0:Renamed A:group", File.ReadAllLines(LibraryFile).Select(Function(l) l.Trim()))
         OnUi(Sub() Main.cmdSL.PerformClick())
         Assert.Equal({"closed", "False"}, OnUi(Function() {CStr(Main.cmdSL.Tag), CStr(Main.pnlSL.Visible)}))
         OnUi(Sub() Main.cmdSL.PerformClick())
@@ -137,6 +148,8 @@ Public Class ExitTests
         OctaflowII64.My.Settings.Reload()
         Try
             Assert.Equal(1234, OctaflowII64.My.Settings.setFlushTime)
+            ' As well as one that nothing assigned during the run.
+            Assert.Equal("uL/min", OctaflowII64.My.Settings.setFlowUnits)
         Finally
             OctaflowII64.My.Settings.setFlushTime = 1000
             OctaflowII64.My.Settings.Save()

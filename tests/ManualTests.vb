@@ -19,6 +19,15 @@ Public Class ManualTests
         Assert.Equal({"1", "LimeGreen"}, OnUi(Function() {CStr(Main.ValveButton11.Tag), Main.ValveButton11.BackColor.Name}))
         OnUi(Sub() Valve(Main.ValveButton11))
         Assert.Equal(0, LastValvePacket(mark)(3))
+        ' Closing valve 1 while valve 14 stays open keeps the set point, 5 PSI as count 173.
+        OnUi(Sub()
+                 Main.TxtPressSet.Text = "5.00"
+                 Valve(Main.ValveButton11)
+                 Valve(Main.ValveButton26)
+                 Valve(Main.ValveButton11)
+             End Sub)
+        Assert.Equal({0, &H80, 173, 0}, {3, 4, 10, 11}.Select(Function(i) CInt(LastValvePacket(mark)(i))))
+        OnUi(Sub() Valve(Main.ValveButton26))
 
         ' Latched: a second valve closes the first.
         OnUi(Sub() Main.cmdLatch.PerformClick())
@@ -151,7 +160,7 @@ Public Class ManualTests
     Public Sub J11_Cleaning_CountsDownTheTypedDurationAndCloses()
         Fresh()
         OnUi(Sub() Main.cmdClean.PerformClick())
-        Assert.Equal({"on", "True", "START", "0 : 05 : 00"}, OnUi(Function() {CStr(Main.cmdClean.Tag), CStr(Main.cmdCleanRun.Visible), Main.cmdCleanRun.Text, Main.txtClean.Text}))
+        Assert.Equal({"on", "True", "START", "0 : 05 : 00", "True"}, OnUi(Function() {CStr(Main.cmdClean.Tag), CStr(Main.cmdCleanRun.Visible), Main.cmdCleanRun.Text, Main.txtClean.Text, CStr(Main.txtClean.TextBox.Width > 0)}))
         OnUi(Sub()
                  Main.txtClean.Text = "0:00:02"
                  Handler(Main, "txtClean_KeyDown", Main.txtClean, Key(Keys.Return))

@@ -23,6 +23,9 @@ Friend Module Program
     Private ReadOnly startLock As New Object
     Private ui As Form1
 
+    ''' <summary>The pressure unit, set point and calibration that the main window showed at the start.</summary>
+    Friend StartShown As String()
+
     Friend ReadOnly Property LibraryFile As String
         Get
             Return Path.Combine(Application.UserAppDataPath, "SL.xml")
@@ -44,6 +47,10 @@ Friend Module Program
         Environment.SetEnvironmentVariable("OCTAFLOW_STANDIN", StandIn)
         File.WriteAllText(Attached, "")
         If File.Exists(LibraryFile) Then File.Delete(LibraryFile)
+        ' Saved in an earlier run: 500 mbar (stored in PSI) and a calibration offset of 10.
+        OctaflowII64.My.Settings.setPressUnits = "mbar"
+        OctaflowII64.My.Settings.setPressure = convertPress(500, "mbar", "PSI")
+        OctaflowII64.My.Settings.setPOffset = 10
         Dim program As New Thread(Sub() GetType(Form1).Assembly.EntryPoint.Invoke(Nothing, New Object() {New String() {}}))
         program.SetApartmentState(ApartmentState.STA)
         program.IsBackground = True
@@ -54,6 +61,9 @@ Friend Module Program
             ui = Application.OpenForms.OfType(Of Form1)().FirstOrDefault()
         Loop Until (ui IsNot Nothing AndAlso ui.IsHandleCreated AndAlso ui.Visible) OrElse Now > until
         Thread.Sleep(1000)
+        StartShown = OnUi(Function() {ui.lbl6.Text, ui.TxtPressSet.Text, CStr(ui.nudCalSensor.Value)})
+        OctaflowII64.My.Settings.setPressUnits = "PSI"
+        OctaflowII64.My.Settings.setPressure = 0
     End Sub
 
     Friend Sub OnUi(action As Action)
@@ -215,6 +225,8 @@ Friend Module Program
                  Main.pressUnits = "PSI"
                  Main.lbl6.Text = "(PSI)"
                  Main.timeUnits = "MS"
+                 Main.TxtPressSet.Text = "0.00"
+                 Main.nudCalSensor.Value = 0
              End Sub)
     End Sub
 

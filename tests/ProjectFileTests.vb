@@ -71,13 +71,16 @@ First note
 
         Dim bad = Opened(TempFile(".oct", "Verx64" & vbCrLf & "PSI" & vbCrLf & "MS" & vbCrLf & "uL/min" & vbCrLf & "wide"), Main.cmdOpen)
         Assert.Contains(bad.Messages, Function(m) m.StartsWith("File could not be opened."))
+        ' A file without the header goes to convertFile, which answers a bad one the same way.
+        bad = Opened(TempFile(".oct", String.Join(vbCrLf, "not a project file at all".Split(" "c))), Main.cmdOpen)
+        Assert.Contains(bad.Messages, Function(m) m.StartsWith("File could not be opened."))
     End Sub
 
     <Fact>
     Public Sub J4_Open_ReadsAnOlderProjectThroughConvertFile()
         Fresh()
-        Dim older = "PSI
-MS
+        Dim older = "kPa
+SEC
 uL/min
 1
 0
@@ -118,6 +121,8 @@ Old note
         Assert.Equal({"1", "ON", "5", "Buffer", "100", "2", "", "12", "5", "OFF", "", "35"}, Row(f, 0))
         Assert.Equal({"5:Buffer:2:10"}, OnUi(Function() {f.valves(1).Number & ":" & f.valves(1).Solution & ":" & f.valves(1).Pressure & ":" & f.valves(1).Syringe}))
         Assert.Equal("Old note", OnUi(Function() f.rtbNotes.Text.Trim()))
+        ' The window and the main window show the file's units.
+        Assert.Equal({"On Time (s)", "Pressure (kPa)", "(kPa)", "kPa", "SEC"}, OnUi(Function() {f.StepGrid.Columns("colTime").HeaderText, f.StepGrid.Columns("colPressure").HeaderText, Main.lbl6.Text, Main.pressUnits, Main.timeUnits}))
     End Sub
 
     <Fact>
@@ -139,7 +144,8 @@ Old note
         Assert.Equal({"1", "ON", "3", "Saline B", "1.5", "25.00", "", "12", "5", "OFF", "", "66"}, Row(again, 0))
         Assert.Equal("7", Row(again, 1)(4))
         Assert.Equal({"3:Saline:0.5:10"}, OnUi(Function() {again.valves(1).Number & ":" & again.valves(1).Solution & ":" & again.valves(1).Pressure & ":" & again.valves(1).Syringe}))
-        Assert.Equal("Second note", OnUi(Function() again.rtbNotes.Text.Trim()))
+        ' The notes come back as they were, with no line added.
+        Assert.Equal("Second note", OnUi(Function() again.rtbNotes.Text))
 
         ' An untitled window goes through the Save dialog.
         Dim untitled = TempFile(".oct")

@@ -22,7 +22,13 @@ Namespace My
         End Sub
 
         Private Sub SaveSettingsOnShutdown(sender As Object, e As Global.System.EventArgs) Handles Me.Shutdown
-            If Me.SaveMySettingsOnExit Then Global.OctaflowII64.My.Settings.Save()
+            If Not Me.SaveMySettingsOnExit Then Return
+            ' Mono saves a setting left unassigned during the run as an empty value; assigning each
+            ' its own value keeps it.
+            For Each setting As Global.System.Configuration.SettingsProperty In Global.OctaflowII64.My.Settings.Properties
+                Global.OctaflowII64.My.Settings(setting.Name) = Global.OctaflowII64.My.Settings(setting.Name)
+            Next
+            Global.OctaflowII64.My.Settings.Save()
         End Sub
     End Class
 End Namespace
