@@ -1357,7 +1357,7 @@ Partial Class Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1180, 760)
+        Me.ClientSize = New System.Drawing.Size(1712, 832)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.pnlSL)
         Me.Controls.Add(Me.ManifoldToolStrip)

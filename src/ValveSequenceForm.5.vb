@@ -45,6 +45,9 @@ Partial Public Class ValveSequenceForm
             Dim imgIndex As Integer = 0
             ' Header-row presses (index -1) are recorded above but change nothing else.
             If e.RowIndex < 0 Then Exit Sub
+            ' Mono's grid moves the selection on a press of any button; the selection under a right
+            ' click is kept, as under .NET, and dgv1_CellMouseUp restores it.
+            rightClickSelection = If(e.Button = Windows.Forms.MouseButtons.Right AndAlso e.ColumnIndex >= 0 AndAlso StepGrid(e.ColumnIndex, e.RowIndex).Selected, StepGrid.SelectedCells.Cast(Of DataGridViewCell)().ToArray(), Nothing)
 
             ' The ALT tag holds a bit mask of the alternate valves as text and is read back with
             ' Val, so a missing or blank tag counts as 0.
@@ -143,6 +146,7 @@ Partial Public Class ValveSequenceForm
         Dim selCellCount As Integer
         Dim selColIndex(), selRowIndex() As Integer
 
+        If rightClickSelection IsNot Nothing Then Array.ForEach(rightClickSelection, Sub(c) c.Selected = True)
         selCellCount = StepGrid.GetCellCount(DataGridViewElementStates.Selected)
         ReDim selColIndex(selCellCount - 1)
         ReDim selRowIndex(selCellCount - 1)

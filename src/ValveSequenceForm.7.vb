@@ -122,9 +122,8 @@ Partial Public Class ValveSequenceForm
     End Sub
 
     Private Sub mnuRemoveLoop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRemoveLoop.Click
-        ' Clears the loop range and step count but leaves LPCount as it was, then restores the
-        ' loop button and labels on Form1.
-        seqData.StepCount = 0
+        ' Clears the loop range and count, then restores the loop button and labels on Form1.
+        seqData.LPCount = 0
         seqData.LPStart = 0
         seqData.LPEnd = 0
 

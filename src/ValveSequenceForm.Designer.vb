@@ -741,7 +741,7 @@ Partial Class ValveSequenceForm
         '
         'colSYNC
         '
-        Me.colSYNC.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.colSYNC.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
         DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
         DataGridViewCellStyle2.BackColor = System.Drawing.Color.PowderBlue
         Me.colSYNC.DefaultCellStyle = DataGridViewCellStyle2

@@ -154,6 +154,7 @@ Partial Public Class ValveSequenceForm
     Private dgvActiveCol As Integer
     Private dgvActiveRow0 As Integer
     Private dgvActiveCol0 As Integer
+    Private rightClickSelection As DataGridViewCell()
     Private _valveNumberOffset As Integer = 100
     Private _valveNumberLeft As Integer
     Private _valveNumberTop As Integer

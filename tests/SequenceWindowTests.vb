@@ -18,6 +18,14 @@ Public Class SequenceWindowTests
         Handler(f, "dgv1_CellMouseUp", f.StepGrid, e)
     End Sub
 
+    ''' <summary>A click on a cell as the grid itself takes it, through its own mouse handling.</summary>
+    Private Shared Sub GridMouse(f As ValveSequenceForm, row As Integer, column As String, button As MouseButtons)
+        Dim cell = f.StepGrid.GetCellDisplayRectangle(f.StepGrid.Columns(column).Index, row, False)
+        For Each name In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.StepGrid, {Mouse(button, cell.X + 5, cell.Y + 5)})
+        Next
+    End Sub
+
     Private Shared Function Menu(f As ValveSequenceForm, name As String) As ToolStripMenuItem
         Return CType(Field(f, name), ToolStripMenuItem)
     End Function
@@ -79,6 +87,20 @@ Public Class SequenceWindowTests
         Try
             Dim all = NewSequence()
             Assert.Equal(Enumerable.Range(1, 32), OnUi(Function() Enumerable.Range(1, all.valves(0).Number).Select(Function(i) all.valves(i).Number).ToList()))
+            ' Scrolled fully right, valve 32 is drawn inside the space; given a solution, a click adds its step.
+            OnUi(Sub() all.ValueScrollBar.Value = all.ValueScrollBar.Maximum - all.ValueScrollBar.LargeChange + 1)
+            Dim last = OnUi(Function() ValvePoint(all, 32))
+            Assert.InRange(last.X, 0, OnUi(Function() all.MainSplitter.Panel1.ClientSize.Width - 30))
+            Assert.Equal(Reservoir, OnUi(Function() Pixel(all, last.X + 20, 170)))
+            OnUi(Sub()
+                     ClickValve(all, 32, MouseButtons.Right, 30)
+                     all.ValveContextMenu.Close()
+                     all.mnuProperties.PerformClick()
+                     all.txtS.Text = "Saline"
+                     all.cmdSave.PerformClick()
+                     ClickValve(all, 32)
+                 End Sub)
+            Assert.Equal("32", OnUi(Function() Cell(all, 0, "colValve")))
         Finally
             OctaflowII64.My.Settings.setDisplayMode = False
         End Try
@@ -183,13 +205,18 @@ Public Class SequenceWindowTests
              End Sub)
         Assert.Equal({"9", "Nine", "Valve 9"}, OnUi(Function() {Cell(f, 1, "colValve"), Cell(f, 1, "colSolution"), CStr(f.StepGrid.Rows(1).Tag)}))
         OnUi(Sub()
-                 GridClick(f, 1, 3)
-                 Main.ItemPause.PerformClick()
+                 For Each pause In {1, 2}
+                     GridClick(f, 1, 3)
+                     Main.ItemPause.PerformClick()
+                 Next
              End Sub)
-        Assert.Equal({"PAUSE", "PAUSE"}, OnUi(Function() {CStr(f.StepGrid.Rows(1).Tag), Cell(f, 1, "colSolution")}))
+        Assert.Equal({"PAUSE", "PAUSE", "PAUSE"}, OnUi(Function() {CStr(f.StepGrid.Rows(1).Tag), Cell(f, 1, "colSolution"), CStr(f.StepGrid.Rows(2).Tag)}))
+        ' A right click on one of two selected rows deletes both.
         OnUi(Sub()
                  f.StepGrid.ClearSelection()
                  f.StepGrid.Rows(1).Cells(3).Selected = True
+                 f.StepGrid.Rows(2).Cells(3).Selected = True
+                 GridMouse(f, 1, "colSolution", MouseButtons.Right)
                  f.mnuDeleteRow.PerformClick()
              End Sub)
         Assert.Equal({"5", "9", "5"}, OnUi(Function() Enumerable.Range(0, 3).Select(Function(i) Cell(f, i, "colValve")).ToArray()))
@@ -221,8 +248,9 @@ Public Class SequenceWindowTests
         OnUi(Sub()
                  CType(Field(f, "Button1"), Button).PerformClick()
                  Menu(f, "mnuRemoveLoop").PerformClick()
+                 Handler(f, "cmsStep_Opening", Field(f, "StepContextMenu"), New ComponentModel.CancelEventArgs())
              End Sub)
-        Assert.Equal({"0", "0"}, OnUi(Function() {CStr(f.seqData.LPStart), CStr(f.seqData.LPEnd)}))
+        Assert.Equal({"0", "0", "0", "True"}, OnUi(Function() {CStr(f.seqData.LPStart), CStr(f.seqData.LPEnd), CStr(f.seqData.LPCount), CStr(Menu(f, "mnuAddLoop").Available)}))
 
         ' Set Selected Cells to Same Value, Clear Column, Clear Row.
         OnUi(Sub()
@@ -231,7 +259,7 @@ Public Class SequenceWindowTests
                  f.StepGrid.Rows(0).Cells("colTime").Selected = True
                  f.StepGrid.Rows(1).Cells("colTime").Selected = True
                  f.StepGrid.Rows(2).Cells("colTime").Selected = True
-                 Handler(f, "dgv1_CellMouseUp", f.StepGrid, New DataGridViewCellMouseEventArgs(4, 0, 5, 5, Mouse(MouseButtons.Right)))
+                 GridMouse(f, 0, "colTime", MouseButtons.Right)
                  Menu(f, "mnuSetRows").PerformClick()
              End Sub)
         Assert.Equal({"50", "50", "50"}, OnUi(Function() Enumerable.Range(0, 3).Select(Function(i) Cell(f, i, "colTime")).ToArray()))
@@ -263,8 +291,9 @@ Public Class SequenceWindowTests
              End Sub)
         Assert.Equal({"OFF", "OFF"}, OnUi(Function() {Cell(f, 0, "colSYNC"), Cell(f, 0, "colFLUSH")}))
 
-        ' The ALT cell's four zones are ALT1 (32), ALT2 (64), ALT3 (1) and ALT4 (2).
+        ' The ALT cell's four zones are ALT1 (32), ALT2 (64), ALT3 (1) and ALT4 (2), all within the grid.
         Dim alt = OnUi(Function() f.StepGrid.Columns("colALT").Index)
+        Assert.True(OnUi(Function() f.StepGrid.GetCellDisplayRectangle(alt, 0, False).Right <= f.StepGrid.ClientSize.Width))
         Dim tags As New List(Of String)
         For Each x In {5, 15, 30, 40, 5}
             OnUi(Sub() Handler(f, "dgv1_CellMouseDown", f.StepGrid, New DataGridViewCellMouseEventArgs(alt, 0, x, 5, Mouse(MouseButtons.Left, x, 5))))
