@@ -18,7 +18,8 @@ End Class
 ''' with the stand-in instrument attached, and runs each test step on that thread.
 ''' </summary>
 Friend Module Program
-    Friend ReadOnly StandIn As String = Path.Combine(Path.GetTempPath(), "octaflow-tests-" & Process.GetCurrentProcess().Id)
+    ''' <summary>The stand-in's folder, attached by tests/run before any test can load the program's USB module.</summary>
+    Friend ReadOnly StandIn As String = Environment.GetEnvironmentVariable("OCTAFLOW_STANDIN")
     Friend ReadOnly Attached As String = Path.Combine(StandIn, "attached")
     Private ReadOnly startLock As New Object
     Private ui As Form1
@@ -43,9 +44,6 @@ Friend Module Program
     End Property
 
     Private Sub Start()
-        Directory.CreateDirectory(StandIn)
-        Environment.SetEnvironmentVariable("OCTAFLOW_STANDIN", StandIn)
-        File.WriteAllText(Attached, "")
         If File.Exists(LibraryFile) Then File.Delete(LibraryFile)
         ' Saved in an earlier run: 500 mbar (stored in PSI) and a calibration offset of 10.
         OctaflowII64.My.Settings.setPressUnits = "mbar"
