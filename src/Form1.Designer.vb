@@ -430,7 +430,8 @@ Partial Class Form1
         '
         'txtClean
         '
-        Me.txtClean.Size = New System.Drawing.Size(90, 39)
+        Me.txtClean.Size = New System.Drawing.Size(110, 39)
+        Me.txtClean.TextBox.MinimumSize = New System.Drawing.Size(110, 0)
         Me.txtClean.Visible = False
         Me.txtClean.Name = "txtClean"
         '

@@ -1,6 +1,5 @@
 Public Class frmAbout
     Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim i As Long
 
 
         ' Command 10 requests the serial number; readSN makes the reader thread copy bytes 1 to 10
@@ -8,10 +7,12 @@ Public Class frmAbout
         bufferOUT(0) = 10
         sendOutput()
         readSN = True
-        ' The empty loop only waits for that reply; if none has arrived, the previous serialNumber
-        ' is shown.
-        For i = 1 To 8000000
-        Next
+        ' Wait until the reader thread has taken that reply and cleared readSN, at most half a
+        ' second; with no instrument the previous serialNumber is shown.
+        Dim waited As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
+        Do While readSN And waited.ElapsedMilliseconds < 500
+            Threading.Thread.Sleep(1)
+        Loop
         Label1.Text() = "OctaflowIIx64" & " " & String.Format("Version {0}", My.Application.Info.Version.ToString)
         Label3.Text() = "Licensee: " & My.Application.Info.CompanyName()
         Label4.Text() = "Device SN: " & serialNumber

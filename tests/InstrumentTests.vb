@@ -123,31 +123,33 @@ Public Class InstrumentTests
     <Fact>
     Public Sub J18_J19_SerialNumber_IsSentWithOkAndShownByAbout()
         Fresh()
-        Dim mark = Sent().Count
-        OnUi(Sub() Handler(Main, "Form1_KeyDown", Main, Key(Keys.F8 Or Keys.Control Or Keys.Alt)))
-        Assert.Equal({"True", "True", USB.serialNumber}, OnUi(Function() {CStr(Main.txtSN.Visible), CStr(Main.cmdOK.Visible), Main.txtSN.Text}))
-        OnUi(Sub()
-                 Main.txtSN.Text = "SN12345678"
-                 Main.cmdOK.PerformClick()
-             End Sub)
-        Dim packet = SentSince(mark).Single(Function(p) p(0) = 11)
-        Assert.Equal("SN12345678", Text.Encoding.ASCII.GetString(packet, 1, 10))
-        Assert.False(OnUi(Function() Main.txtSN.Visible))
-
-        ' About waits only a moment for the reply to command 10 and otherwise shows the serial number
-        ' read before, so a later look shows the reply to an earlier one.
-        Dim shown As String() = Nothing
-        For look = 1 To 5
-            OnUi(Sub() Main.AboutToolStripMenuItem.PerformClick())
-            Dim about = OnUi(Function() Application.OpenForms.OfType(Of frmAbout)().Single())
-            shown = OnUi(Function() {about.Label1.Text, about.Label3.Text, about.Label4.Text})
-            OnUi(Sub() about.cmdOK.PerformClick())
-            If shown(2) = "Device SN: SN12345678" Then Exit For
-            Threading.Thread.Sleep(300)
-        Next
         ' Version and licensee come from the application's information (under the test runner, the runner's).
         Dim info = OnUi(Function() OctaflowII64.My.MyProject.Application.Info)
-        Assert.Equal({"OctaflowIIx64 Version " & info.Version.ToString(), "Licensee: " & info.CompanyName, "Device SN: SN12345678"}, shown)
+        ' Each new serial number shows at the first look in About, from an instrument slow to answer.
+        Dim slow = Path.Combine(StandIn, "slow")
+        File.WriteAllText(slow, "")
+        Try
+            For Each serial In {"OCT2024X07", "0000000000", "OCT2024X07"}
+                Dim mark = Sent().Count
+                OnUi(Sub() Handler(Main, "Form1_KeyDown", Main, Key(Keys.F8 Or Keys.Control Or Keys.Alt)))
+                Assert.Equal({"True", "True", USB.serialNumber}, OnUi(Function() {CStr(Main.txtSN.Visible), CStr(Main.cmdOK.Visible), Main.txtSN.Text}))
+                OnUi(Sub()
+                         Main.txtSN.Text = serial
+                         Main.cmdOK.PerformClick()
+                     End Sub)
+                Dim packet = SentSince(mark).Single(Function(p) p(0) = 11)
+                Assert.Equal(serial, Text.Encoding.ASCII.GetString(packet, 1, 10))
+                Assert.False(OnUi(Function() Main.txtSN.Visible))
+
+                OnUi(Sub() Main.AboutToolStripMenuItem.PerformClick())
+                Dim about = OnUi(Function() Application.OpenForms.OfType(Of frmAbout)().Single())
+                Dim shown = OnUi(Function() {about.Label1.Text, about.Label3.Text, about.Label4.Text})
+                OnUi(Sub() about.cmdOK.PerformClick())
+                Assert.Equal({"OctaflowIIx64 Version " & info.Version.ToString(), "Licensee: " & info.CompanyName, "Device SN: " & serial}, shown)
+            Next
+        Finally
+            File.Delete(slow)
+        End Try
     End Sub
 
     ''' <summary>A firmware file in the layout upgradeFirmware reads: records of 141 characters.</summary>

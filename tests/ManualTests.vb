@@ -160,7 +160,8 @@ Public Class ManualTests
     Public Sub J11_Cleaning_CountsDownTheTypedDurationAndCloses()
         Fresh()
         OnUi(Sub() Main.cmdClean.PerformClick())
-        Assert.Equal({"on", "True", "START", "0 : 05 : 00", "True"}, OnUi(Function() {CStr(Main.cmdClean.Tag), CStr(Main.cmdCleanRun.Visible), Main.cmdCleanRun.Text, Main.txtClean.Text, CStr(Main.txtClean.TextBox.Width > 0)}))
+        ' The box is wide enough for its text.
+        Assert.Equal({"on", "True", "START", "0 : 05 : 00", "True"}, OnUi(Function() {CStr(Main.cmdClean.Tag), CStr(Main.cmdCleanRun.Visible), Main.cmdCleanRun.Text, Main.txtClean.Text, CStr(Main.txtClean.TextBox.ClientSize.Width > TextRenderer.MeasureText(Main.txtClean.Text, Main.txtClean.TextBox.Font).Width)}))
         OnUi(Sub()
                  Main.txtClean.Text = "0:00:02"
                  Handler(Main, "txtClean_KeyDown", Main.txtClean, Key(Keys.Return))

@@ -5,7 +5,8 @@
 ' holds a file named "attached"; without it no device is listed. Each OUT transfer adds a line of
 ' hex bytes to "sent.log" in that folder. While a file named "silent" is there as well, the
 ' instrument takes OUT transfers but answers no IN transfer; while a file named "garbled" is there,
-' it echoes downloaded steps with their byte 1 inverted. Its answers are computed from what
+' it echoes downloaded steps with their byte 1 inverted; while a file named "slow" is there, it
+' takes 50 ms instead of 1 ms to answer a command. Its answers are computed from what
 ' the program sends: status, download echoes, the run of the downloaded steps, the serial number
 ' and the firmware block exchange.
 
@@ -158,7 +159,7 @@ Friend Module StandIn
             answering = replies.Count > 0
         End SyncLock
         ' A device takes a moment to answer.
-        If answering Then Thread.Sleep(1)
+        If answering Then Thread.Sleep(If(File.Exists(Path.Combine(Folder, "slow")), 50, 1))
         SyncLock gate
             Dim packet As Byte() = If(replies.Count > 0, replies.Dequeue(), StatusPacket())
             Array.Clear(buf, 0, buf.Length)
