@@ -23,6 +23,8 @@ Partial Public Class Form1
     Friend changePressUnits As Boolean = False
     Friend changeTimeUnits As Boolean = False
     Dim recValve(40) As Byte
+    ' The valve number that each bit (8 * j + k below) stood for when it turned on.
+    Dim recBitValve(39) As Integer
     Friend timeUnits As String = "MS"
     Dim pressUpdateEnable As Boolean = False
     Dim pressChangedByKnobArrow As Boolean = False
@@ -185,6 +187,7 @@ Partial Public Class Form1
 
                                 End If
                             End If
+                            recBitValve(8 * j + k) = recValve1
 
                             Exit For
                         End If
@@ -194,18 +197,20 @@ Partial Public Class Form1
                             Dim recTime As TimeSpan = recEnd.Subtract(recStart)
 
                             'Check if valve is in project
+                            ' With no open sequence window nothing is recorded and frmPMActive keeps
+                            ' its window. recValve is still updated below, so this edge is not seen
+                            ' again.
+                            If Me.ActiveMdiChild Is Nothing Then Exit For
                             frmPMActive = Me.ActiveMdiChild
-                            ' With no open sequence window nothing is recorded. recValve is still
-                            ' updated below, so this edge is not seen again.
-                            If frmPMActive Is Nothing Then Exit For
-                            Dim ValveNum As Integer = recValve1
+                            ' The valve that turned off, which need not be the last one turned on.
+                            Dim ValveNum As Integer = recBitValve(8 * j + k)
                             Dim kk As Integer
                             ' valves(0).Number holds the valve count. kk ending at count + 1 means
-                            ' no match was found.
+                            ' no match was found. The ALT and FLUSH channels of byte 0 are no valves.
                             For kk = 1 To frmPMActive.valves(0).Number
                                 If ValveNum = frmPMActive.valves(kk).Number Then Exit For
                             Next
-                            If kk = frmPMActive.valves(0).Number + 1 Then
+                            If j > 0 And kk = frmPMActive.valves(0).Number + 1 Then
                                 MsgBox("Valve is not currently in project." + Chr(10) + Chr(13) + "A Valve must be added to the project before it can be used.", MsgBoxStyle.Information, "Octaflow II")
                                 Exit For
                             End If
@@ -234,7 +239,7 @@ Partial Public Class Form1
 
                             Else
                                 'Add Valve
-                                frmPMActive.StepGrid.Rows.Add(frmPMActive.StepGrid.RowCount, "OFF", recValve1, frmPMActive.valves(kk).Solution, "", "N/A", "N/A", My.Settings.setSpikeVolt, My.Settings.setSpikeTime, "OFF")
+                                frmPMActive.StepGrid.Rows.Add(frmPMActive.StepGrid.RowCount, "OFF", ValveNum, frmPMActive.valves(kk).Solution, "", "N/A", "N/A", My.Settings.setSpikeVolt, My.Settings.setSpikeTime, "OFF")
 
                             End If
 
@@ -245,16 +250,16 @@ Partial Public Class Form1
                                     ' Tag always holds milliseconds and Value is in the column's
                                     ' unit. For example, a 2.4 s hold in the "(s)" column gives
                                     ' Tag 2000 and Value 2.
-                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Tag = 1000 * recTime.Seconds + recTime.Milliseconds
-                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Value = 1000 * recTime.Seconds + recTime.Milliseconds
+                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Tag = Int(recTime.TotalMilliseconds)
+                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Value = Int(recTime.TotalMilliseconds)
 
                                 Case "On Time (s)"
-                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Tag = 1000 * recTime.Seconds
-                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Value = recTime.Seconds
+                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Tag = 1000 * Int(recTime.TotalSeconds)
+                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Value = Int(recTime.TotalSeconds)
 
                                 Case "On Time (min)"
-                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Tag = 60000 * recTime.Minutes
-                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Value = recTime.Minutes
+                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Tag = 60000 * Int(recTime.TotalMinutes)
+                                    frmPMActive.StepGrid.Rows(frmPMActive.StepGrid.RowCount - 2).Cells("colTime").Value = Int(recTime.TotalMinutes)
 
                             End Select
 

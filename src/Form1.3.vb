@@ -78,10 +78,12 @@ Partial Public Class Form1
         Try
             If e.KeyCode = Keys.Escape Then
 
-                ' Escape sends command 8 and redraws all 32 buttons as closed. It changes only
-                ' their colour and Tag, leaving lastValve and valveCount as they were.
+                ' Escape sends command 8 and redraws all 32 buttons as closed: no valve is open
+                ' or latched any more.
                 USB.bufferOUT(0) = 8
                 USB.sendOutput()
+                valveCount = 0
+                lastValve = 0
 
                 ValveButton11.BackColor = Color.FromName("Control")
                 ValveButton11.Tag = "0"

@@ -423,6 +423,7 @@ Partial Public Class Form1
             f.drawGrid()
 
         Catch ex As Exception
+            If objReader IsNot Nothing Then objReader.Dispose()
 
             MsgBox("File could not be opened. It may be corrupt or an invalid file type.", MsgBoxStyle.Information, "Octaflow")
         End Try
@@ -512,6 +513,9 @@ Partial Public Class Form1
 
 
         Catch
+            ' A failed write is reported, and the file is let go of.
+            If File IsNot Nothing Then File.Dispose()
+            MsgBox("File could not be saved.", MsgBoxStyle.Information, "Octaflow")
         End Try
 
 

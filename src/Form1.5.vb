@@ -192,10 +192,10 @@ Partial Public Class Form1
             If dr1.Cells("colFLUSH").Value = "ON" Then DownLoadData(counter, 14) += 32
 
             'set StartStep and EndStep
-            If ActiveSequenceForm.StepGrid.Rows(counter).Cells(0).Tag = "START" Then ActiveSequenceForm.seqData.StartStep = counter + 1
+            If dr1.Cells(0).Tag = "START" Then ActiveSequenceForm.seqData.StartStep = counter
             ' StartStep and EndStep are 1-based step numbers, and 0 means no marker. Grid row
-            ' counter is step counter+1.
-            If ActiveSequenceForm.StepGrid.Rows(counter).Cells(0).Tag = "END" Then ActiveSequenceForm.seqData.EndStep = counter + 1
+            ' counter - 1 is step counter.
+            If dr1.Cells(0).Tag = "END" Then ActiveSequenceForm.seqData.EndStep = counter
         Next
         'assign default values to idle steps based on DFI setting
         For counter = 1 To ActiveSequenceForm.seqData.StepCount
@@ -325,7 +325,7 @@ Partial Public Class Form1
             If currentStep > 0 And currentStep < frmPMActive.StepGrid.RowCount Then
                 ' When this holds, the label shows the row's entered time text instead of the
                 ' countdown.
-                If elapsedTime.Milliseconds > convertTime(frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value, frmPMActive.unitsTime) Then _staticText = frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value
+                If elapsedTime.TotalMilliseconds > convertTime(frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value, frmPMActive.unitsTime) Then _staticText = frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value
                 RemainingTime = TimeSpan.FromMilliseconds(convertTime(frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value, frmPMActive.unitsTime) - elapsedTime.TotalMilliseconds)
                 ' Only flush rows clamp at zero. Other rows can show a negative remainder.
                 If frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colFlush").Value = "ON" Then
@@ -454,7 +454,7 @@ Partial Public Class Form1
         End If
 
         ' Bit 0 of STATUS1 is cleared before the reply is sent, so the reset runs once per
-        ' request. This send has no Try, so a failure propagates out of the tick.
+        ' request. sendOutput itself ignores a failed send.
         If (STATUS1 And 1S) = 1 Then
             STATUS1 = STATUS1 And &HFES
             currentStep = frmPMActive.seqData.StartStep
@@ -480,6 +480,7 @@ Partial Public Class Form1
         Application.Exit()
     End Sub
     Private Sub mnuSave_Click(sender As Object, e As EventArgs) Handles mnuSave.Click
+        If Me.ActiveMdiChild Is Nothing Then Exit Sub
         If Me.ActiveMdiChild.Text.Contains("Untitled") Then
             SaveDialog.Filter = "Octaflow Project (*.oct)|*.oct"
             SaveDialog.FileName = ""

@@ -23,7 +23,7 @@ Partial Public Class Form1
             If Angle < 0 Then Angle += 2 * Math.PI
 
             ' check direction
-            If Angle > PreviousKnobAngle Or (PreviousKnobAngle > 5.5 And Angle < 0.2) Then
+            If (Angle > PreviousKnobAngle And Not (PreviousKnobAngle < 0.2 And Angle > 5.5)) Or (PreviousKnobAngle > 5.5 And Angle < 0.2) Then
                 ' CW
                 PressValue += 0.05
             ElseIf Angle < PreviousKnobAngle Or (PreviousKnobAngle < 0.2 And Angle > 5.5) Then
@@ -180,6 +180,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
+        ' With no sequence window there is nothing to save.
+        If ActiveMdiChild Is Nothing Then Exit Sub
         ' Children titled "Untitled" go through the Save dialog instead.
         If ActiveMdiChild.Text.Contains("Untitled") Then
             SaveDialog.Filter = "Octaflow Project (*.oct)|*.oct"
@@ -194,6 +196,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub mnuSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveAs.Click
+        If ActiveMdiChild Is Nothing Then Exit Sub
         SaveDialog.Filter = "Octaflow Project (*.oct)|*.oct"
         SaveDialog.FileName = ""
         SaveDialog.ShowDialog(Me)
@@ -205,7 +208,7 @@ Partial Public Class Form1
         Try
             ' The button colour holds the mode state: LimeGreen means on, any other colour off.
             If cmdLOOP.BackColor = Color.LimeGreen Then
-                cmdLOOP.BackColor = Color.FromArgb(224, 224, 224, 255)
+                cmdLOOP.BackColor = Color.FromArgb(255, 224, 224, 224)
                 cmdLOOP.ForeColor = Color.FromKnownColor(KnownColor.InactiveCaptionText)
                 ' Bit 0x20 of STATUS0 is loop. The whole status pair is resent with command 1 on
                 ' every toggle.
@@ -237,7 +240,7 @@ Partial Public Class Form1
     End Sub
     Private Sub cmdTRG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTRG.Click
         If cmdTRG.BackColor = Color.LimeGreen Then
-            cmdTRG.BackColor = Color.FromArgb(224, 224, 224, 255)
+            cmdTRG.BackColor = Color.FromArgb(255, 224, 224, 224)
             cmdTRG.ForeColor = Color.FromKnownColor(KnownColor.InactiveCaptionText)
             ' Bit 0x02 of STATUS0 is trigger.
             STATUS0 = STATUS0 And &HFD
@@ -258,7 +261,7 @@ Partial Public Class Form1
     Private Sub cmdSYNC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSYNC.Click
 
         If cmdSYNC.BackColor = Color.LimeGreen Then
-            cmdSYNC.BackColor = Color.FromArgb(224, 224, 224, 255)
+            cmdSYNC.BackColor = Color.FromArgb(255, 224, 224, 224)
             cmdSYNC.ForeColor = Color.FromKnownColor(KnownColor.InactiveCaptionText)
             ' Bit 0x01 of STATUS0 is sync.
             STATUS0 = STATUS0 And &HFE
@@ -566,7 +569,7 @@ Partial Public Class Form1
         Else
             cmdManifold.ToolTipText = "Manifold SHOW"
             cmdManifold.Tag = "show"
-            cmdSYNC.ForeColor = Color.White
+            If cmdSYNC.BackColor = Color.LimeGreen Then cmdSYNC.ForeColor = Color.White
             cmdManifold.Image = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("OctaflowII64.manifold2A.png"))
             ManifoldToolStrip.Visible = True
         End If

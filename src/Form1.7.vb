@@ -222,11 +222,12 @@ Partial Public Class Form1
         c1 = txtClean.Text.IndexOf(":")
         ' Example "1:30:15": c1 = 1 and c2 = 4, giving HRS 1, MIN 30, SEC 15.
         c2 = txtClean.Text.LastIndexOf(":")
+        ' The text needs two colons; with none or one (c1 = c2) the duration is left as it was.
+        If c1 = c2 Then Exit Sub
 
         SEC = Val(Trim(txtClean.Text.Substring((c2 + 1))))
         MIN = Val(Trim(txtClean.Text.Substring((c1 + 1), (c2 - c1 - 1))))
-        ' The text needs two colons. With none, c1 = -1 and Substring(0, -1) throws; with one, c1
-        ' = c2 and the minutes length is -1. Non-numeric parts become 0 through Val.
+        ' Non-numeric parts become 0 through Val.
         HRS = Val(Trim(txtClean.Text.Substring(0, c1)))
 
         My.Settings.setCleanSEC = SEC
@@ -277,14 +278,17 @@ Partial Public Class Form1
 
         Dim frmPchild As ValveSequenceForm
         frmPchild = ActiveMdiChild
+        ' With no active sequence window the run stops all the same, on the window the run display
+        ' follows.
+        If frmPchild Is Nothing Then frmPchild = frmPMActive
 
-        ' Needs an active sequence window, because frmPchild is used without a Nothing check.
         ' StepCount leaves out the last grid row.
         frmPchild.seqData.StepCount = frmPchild.StepGrid.RowCount() - 1
 
         'Pause Run
         STATUS0 = STATUS0 And &B11110111 ' bit3 running(0=nonrunning; 1=running)
-        totalTime = totalTime.Add(Now.Subtract(startTime))
+        ' A pause has already added the interval that ran.
+        If lblRun.Tag = "play" Then totalTime = totalTime.Add(Now.Subtract(startTime))
         bufferOUT(0) = &H1
         bufferOUT(1) = STATUS0
         bufferOUT(2) = STATUS1
@@ -307,12 +311,11 @@ Partial Public Class Form1
 
         'Calculates which step is the next to be run and writes this step into textbox
         If currentStep <= 1 Then  'Before run or First step running
-            ' StartStep is a zero-based row index, so it is shown plus one; StartStep 3 shows step
-            ' 4.
+            ' StartStep is the step number that GridToStepCode found marked, or 0 for none.
             If frmPchild.seqData.StartStep = 0 Then
                 step_num = 1
             Else
-                step_num = CInt(frmPchild.seqData.StartStep + 1)
+                step_num = CInt(frmPchild.seqData.StartStep)
 
             End If
         ElseIf currentStep < frmPchild.seqData.StepCount Then  'If steps still remain to be completed
@@ -417,8 +420,8 @@ Partial Public Class Form1
                 CurrentStartStep = Convert.ToInt32(TxtStartStep.Text) - 1
 
 
-                ' CurrentStartStep is zero-based, so typed 4 gives index 3. Non-numeric text makes
-                ' Convert throw, the Catch skips drawGrid, and the resets after the Try still run.
+                ' CurrentStartStep is zero-based, so typed 4 gives index 3. Non-numeric text, or a
+                ' step past the grid, throws, and the Catch reports it without downloading.
                 For row As Int32 = 0 To ActiveSequenceForm.StepGrid.RowCount - 1
 
                     'delete existing Start Step code and clear background colours
@@ -462,7 +465,10 @@ Partial Public Class Form1
             ActiveSequenceForm.drawGrid()
 
         Catch ex As Exception
-
+            If StopTag Then
+                MsgBox("Check start step." & vbNewLine & "Start step must be a step of the sequence.", MsgBoxStyle.Information, "Octaflow")
+                Exit Sub
+            End If
 
         End Try
 

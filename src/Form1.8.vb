@@ -87,44 +87,48 @@ Partial Public Class Form1
                 If Val(dgvr.Cells("colPressure").Value) < 0 Then
                     MsgBox("Check pressure values." & vbNewLine & "Pressure values must be greater than zero.")
                     gridError = True
-                    unitsPress = ActiveSequenceForm.unitsPress
-                    Select Case unitsPress
-                        Case Is = "atm"
-                            If Val(dgvr.Cells("colPressure").Value) > (1.36) Then
-                                MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 1.36 atms.")
-                                gridError = True
-                            End If
-                        Case Is = "cmH2O"
-                            If Val(dgvr.Cells("colPressure").Value) > 1406 Then
-                                MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 1406 cmH2O.")
-                                gridError = True
-                            End If
-                        Case Is = "inH2O"
-                            If Val(dgvr.Cells("colPressure").Value) > 554 Then
-                                MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 554 inH2O.")
-                                gridError = True
-                            End If
-                        Case Is = "kPa"
-                            If Val(dgvr.Cells("colPressure").Value) > 138 Then
-                                MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 138 kPa.")
-                                gridError = True
-                            End If
-                        Case Is = "mbar"
-                            If Val(dgvr.Cells("colPressure").Value) > 1379 Then
-                                MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 1379 mbars.")
-                                gridError = True
-                            End If
-                        Case Is = "mmHg"
-                            If Val(dgvr.Cells("colPressure").Value) > 1034 Then
-                                MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 1034 mmHg.")
-                                gridError = True
-                            End If
-                        Case Is = "PSI"
-                            If Val(dgvr.Cells("colPressure").Value) > 20 Then
-                                MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 20 PSI.")
-                                gridError = True
-                            End If
-                    End Select
+                End If
+                unitsPress = ActiveSequenceForm.unitsPress
+                Select Case unitsPress
+                    Case Is = "atm"
+                        If Val(dgvr.Cells("colPressure").Value) > (1.36) Then
+                            MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 1.36 atms.")
+                            gridError = True
+                        End If
+                    Case Is = "cmH2O"
+                        If Val(dgvr.Cells("colPressure").Value) > 1406 Then
+                            MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 1406 cmH2O.")
+                            gridError = True
+                        End If
+                    Case Is = "inH2O"
+                        If Val(dgvr.Cells("colPressure").Value) > 554 Then
+                            MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 554 inH2O.")
+                            gridError = True
+                        End If
+                    Case Is = "kPa"
+                        If Val(dgvr.Cells("colPressure").Value) > 138 Then
+                            MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 138 kPa.")
+                            gridError = True
+                        End If
+                    Case Is = "mbar"
+                        If Val(dgvr.Cells("colPressure").Value) > 1379 Then
+                            MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 1379 mbars.")
+                            gridError = True
+                        End If
+                    Case Is = "mmHg"
+                        If Val(dgvr.Cells("colPressure").Value) > 1034 Then
+                            MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 1034 mmHg.")
+                            gridError = True
+                        End If
+                    Case Is = "PSI"
+                        If Val(dgvr.Cells("colPressure").Value) > 20 Then
+                            MsgBox("Check pressure values." & vbNewLine & "Maximum pressure is limited to 20 PSI.")
+                            gridError = True
+                        End If
+                End Select
+                ' Untagged valve rows are held to the spike limits, but for "---", which means no
+                ' spike; ALT, FLUSH and wait steps carry none.
+                If dgvr.Tag = "" AndAlso dgvr.Cells("colSpikeVolt").FormattedValue <> "---" Then
                     If Val(dgvr.Cells("colSpikeVolt").Value) < 3 Or Val(dgvr.Cells("colSpikeVolt").Value) > 22 Then
                         MsgBox("Check spike voltage values." & vbNewLine & "Spike volatage must be between 3 and 22 VDC.")
                         gridError = True
@@ -177,46 +181,52 @@ Partial Public Class Form1
         Dim inStream As System.IO.FileStream
         inStream = File.Open(fn, FileMode.Open)
         Array.Clear(Vsum, 0, 3)
-        ' Rows 0 to 144 give 145 * 64 = 9280 image bytes in FlashBuffer(0 to 9279). The trailer
-        ' fills 9280 to 9343, so 146 blocks of 64 bytes in all.
-        For row As Integer = 0 To 144
-            ' Records are read 141 bytes apart, starting at record 91, with the first 9 characters
-            ' of each skipped. 141 = 9 header characters + 128 hex digits for 64 bytes + 2
-            ' checksum digits + CR LF. Row 0 starts at 141 * 91 + 9 = 12840.
-            inStream.Position = 141 * (row + 91) + 9
-            For i As Integer = 0 To 63
-                ' A non-hex character makes CByte throw, and nothing in this method catches it.
+        Try
+            ' Rows 0 to 144 give 145 * 64 = 9280 image bytes in FlashBuffer(0 to 9279). The trailer
+            ' fills 9280 to 9343, so 146 blocks of 64 bytes in all.
+            For row As Integer = 0 To 144
+                ' Records are read 141 bytes apart, starting at record 91, with the first 9 characters
+                ' of each skipped. 141 = 9 header characters + 128 hex digits for 64 bytes + 2
+                ' checksum digits + CR LF. Row 0 starts at 141 * 91 + 9 = 12840.
+                inStream.Position = 141 * (row + 91) + 9
+                For i As Integer = 0 To 63
+                    ' A non-hex character makes CByte throw; the file is then reported and let go of.
+                    bvalA = CByte("&H" & Chr(inStream.ReadByte))
+                    bvalB = CByte("&H" & Chr(inStream.ReadByte))
+                    FlashBuffer((64 * row) + i) = (bvalA * 16) + bvalB
+                    ' Vsum(0) is the XOR of every image byte, Vsum(1) of byte 0 of each row, and
+                    ' Vsum(2) of byte 31 of each row.
+                    Vsum(0) = Vsum(0) Xor CByte(bvalA * 16 + bvalB)
+                    If i = 0 Then
+                        Vsum(1) = Vsum(1) Xor CByte(bvalA * 16 + bvalB)
+                    End If
+                    If i = 31 Then
+                        Vsum(2) = Vsum(2) Xor CByte(bvalA * 16 + bvalB)
+                    End If
+                Next
+            Next row
+            ' The trailer order is 0, Vsum(2), Vsum(1), Vsum(0), then four bytes read from the file,
+            ' then 56 bytes of &H30.
+            FlashBuffer(9280) = &H0
+            FlashBuffer(9281) = Vsum(2)
+            FlashBuffer(9282) = Vsum(1)
+            FlashBuffer(9283) = Vsum(0)
+            ' 33293 = 141 * 236 + 17, which is 17 characters into the record after the last data row.
+            inStream.Position = 33293
+            For i As Integer = 0 To 3
                 bvalA = CByte("&H" & Chr(inStream.ReadByte))
                 bvalB = CByte("&H" & Chr(inStream.ReadByte))
-                FlashBuffer((64 * row) + i) = (bvalA * 16) + bvalB
-                ' Vsum(0) is the XOR of every image byte, Vsum(1) of byte 0 of each row, and
-                ' Vsum(2) of byte 31 of each row.
-                Vsum(0) = Vsum(0) Xor CByte(bvalA * 16 + bvalB)
-                If i = 0 Then
-                    Vsum(1) = Vsum(1) Xor CByte(bvalA * 16 + bvalB)
-                End If
-                If i = 31 Then
-                    Vsum(2) = Vsum(2) Xor CByte(bvalA * 16 + bvalB)
-                End If
+                FlashBuffer(9284 + i) = (bvalA * 16) + bvalB
             Next
-        Next row
-        ' The trailer order is 0, Vsum(2), Vsum(1), Vsum(0), then four bytes read from the file,
-        ' then 56 bytes of &H30.
-        FlashBuffer(9280) = &H0
-        FlashBuffer(9281) = Vsum(2)
-        FlashBuffer(9282) = Vsum(1)
-        FlashBuffer(9283) = Vsum(0)
-        ' 33293 = 141 * 236 + 17, which is 17 characters into the record after the last data row.
-        inStream.Position = 33293
-        For i As Integer = 0 To 3
-            bvalA = CByte("&H" & Chr(inStream.ReadByte))
-            bvalB = CByte("&H" & Chr(inStream.ReadByte))
-            FlashBuffer(9284 + i) = (bvalA * 16) + bvalB
-        Next
-        For i As Integer = 8 To 63
-            FlashBuffer(9280 + i) = &H30
-        Next
-        inStream.Close()
+            For i As Integer = 8 To 63
+                FlashBuffer(9280 + i) = &H30
+            Next
+        Catch
+            MsgBox("File could not be opened. It may be corrupt or an invalid file type.", MsgBoxStyle.Information, "Octaflow")
+            Exit Sub
+        Finally
+            inStream.Close()
+        End Try
         frmMsgBox.MdiParent = Me
         frmMsgBox.Show()
     End Sub
@@ -335,6 +345,7 @@ Partial Public Class Form1
         Dim valveByte(32) As Integer
         Dim valveNumber As Integer = 0
         f2 = Me.ActiveMdiChild
+        If f2 Is Nothing Then Exit Sub
         ' Index 0 is never set, and valves 1 to 32 index the array directly. A valve number
         ' outside 0 to 32 throws here.
         Array.Clear(valveByte, 1, 32)
@@ -343,9 +354,10 @@ Partial Public Class Form1
             valveByte(f2.valves(k).Number) = 1
         Next
         For j As Integer = 0 To f2.StepGrid.RowCount - 2
-            valveNumber = f2.StepGrid.Rows(j).Cells("colValve").Value
+            ' A step with no valve, such as FLUSH ("N/A"), reads as 0 and is passed over.
+            valveNumber = Val(f2.StepGrid.Rows(j).Cells("colValve").Value)
             ' Each valve is added once, in order of first appearance.
-            If valveByte(valveNumber) = 0 Then
+            If valveNumber > 0 AndAlso valveByte(valveNumber) = 0 Then
                 valveByte(valveNumber) = 1
                 f2.addValve(f2.StepGrid.Rows(j).Cells("colValve").Value)
             End If

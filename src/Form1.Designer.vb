@@ -323,7 +323,7 @@ Partial Class Form1
         Me.cmdSYNC.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.cmdSYNC.Text = "SYNC"
         Me.cmdSYNC.ToolTipText = "Sync Disabled"
-        Me.cmdSYNC.BackColor = System.Drawing.Color.FromArgb(224, 224, 224, 255)
+        Me.cmdSYNC.BackColor = System.Drawing.Color.FromArgb(255, 224, 224, 224)
         Me.cmdSYNC.Name = "cmdSYNC"
         '
         'cmdTRG
@@ -331,7 +331,7 @@ Partial Class Form1
         Me.cmdTRG.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.cmdTRG.Text = "TRG"
         Me.cmdTRG.ToolTipText = "Trigger Disabled"
-        Me.cmdTRG.BackColor = System.Drawing.Color.FromArgb(224, 224, 224, 255)
+        Me.cmdTRG.BackColor = System.Drawing.Color.FromArgb(255, 224, 224, 224)
         Me.cmdTRG.Name = "cmdTRG"
         '
         'cmdLOOP
@@ -339,7 +339,7 @@ Partial Class Form1
         Me.cmdLOOP.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.cmdLOOP.Text = "LOOP"
         Me.cmdLOOP.ToolTipText = "Loop Disabled"
-        Me.cmdLOOP.BackColor = System.Drawing.Color.FromArgb(224, 224, 224, 255)
+        Me.cmdLOOP.BackColor = System.Drawing.Color.FromArgb(255, 224, 224, 224)
         Me.cmdLOOP.Name = "cmdLOOP"
         '
         'ToolStripSeparator2

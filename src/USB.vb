@@ -136,9 +136,9 @@ Module USB
     Public Sub initializeUSB()
 
         ' The class GUID is set before the list is rebuilt so the new list enumerates devices of
-        ' that class.
+        ' that class; the new list reports plugging to PnP_Handler as the first one did.
         CyConst.SetClassGuid("{f1fa2f8f-1ce1-49aa-b267-03705c5b7fc2}")
-        usbDevices = New USBDeviceList(CyConst.DEVICES_CYUSB)
+        usbDevices = New USBDeviceList(CyConst.DEVICES_CYUSB, evHandler)
     End Sub
 
     ''' <summary>
@@ -284,7 +284,7 @@ Module USB
                             If (startPos = &H40) Then
                                 tmpFlash = True
                                 For k = 0 To 63  'after 64 bytes are received in buffer, the file starting at the block position is loaded from splash screen and compared.
-                                    If (dataOUT(k) <> FlashBuffer(64 * block + k)) Then
+                                    If (dataIN(k) <> FlashBuffer(64 * block + k)) Then
                                         tmpFlash = False
                                         Exit For   'If compared data read from the flash is not the same age, then the progress bar freezes (system will be reset by the end of the download)
                                     End If
@@ -310,9 +310,9 @@ Module USB
                             Else
                                 dataOUT(0) = &H74
                                 dataOUT(1) = &H9F
-                                ' Each prompt adds 0.67, so 146 prompts give about 97.8 on the
-                                ' bar.
-                                Progress += 0.67
+                                ' The bar follows the blocks written, 0.67 each, so a block
+                                ' written again does not move it past the end.
+                                Progress = 0.67 * block
                             End If
                             retVal = myDev.BulkOutEndPt.XferData(dataOUT, 2)
                             bufferIN(0) = 0      ' first byte contains the command

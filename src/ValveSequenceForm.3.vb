@@ -343,15 +343,15 @@ Partial Public Class ValveSequenceForm
             txtFlow.Text = valves(ValvePropertiesBox.Tag).FlowRate
             Select Case valves(ValvePropertiesBox.Tag).Syringe
                 Case 5
-                    cmbVP.SelectedItem = 0
+                    cmbVP.SelectedIndex = 0
                 Case 10
-                    cmbVP.SelectedItem = 1
+                    cmbVP.SelectedIndex = 1
                 Case 20
-                    cmbVP.SelectedItem = 2
+                    cmbVP.SelectedIndex = 2
                 Case 30
-                    cmbVP.SelectedItem = 3
+                    cmbVP.SelectedIndex = 3
                 Case 60
-                    cmbVP.SelectedItem = 4
+                    cmbVP.SelectedIndex = 4
             End Select
         End With
     End Sub
@@ -388,7 +388,7 @@ Partial Public Class ValveSequenceForm
         End Try
     End Sub
     Private Sub mnuProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProperties.Click
-        ' Only four pressure units get a label here. Any other unit leaves Label3 unchanged.
+        ' Any other unit, such as atm from a project file, is named as it is.
         Select Case unitsPress
             Case "PSI"
                 Label3.Text = "Pressure (PSI)"
@@ -398,6 +398,8 @@ Partial Public Class ValveSequenceForm
                 Label3.Text = "Pressure (mbar)"
             Case "kPa"
                 Label3.Text = "Pressure (kPa)"
+            Case Else
+                Label3.Text = "Pressure (" & unitsPress & ")"
         End Select
         ValvePropertiesBox.Visible = True
     End Sub

@@ -42,17 +42,19 @@ Partial Public Class ValveSequenceForm
         ' Update valve properties from valve props form
         Try
             ' valveID holds the number from before this overwrite, so the menu item and the grid
-            ' rows that used the old number can still be found below. If any conversion in this
-            ' block throws, the later fields keep their old values and the box stays visible. The
-            ' menu and grid code after the Try still runs.
-            valves(Val(ValvePropertiesBox.Tag)).Number = ValveNameBox.Text
+            ' rows that used the old number can still be found below. The numbers are read first:
+            ' one that is not a number is reported, the valve keeps all its values and the box
+            ' stays visible.
+            Dim number As Integer = ValveNameBox.Text, flowRate As Single = txtFlow.Text
+            Dim spikeVolt As Single = txtSV.Text, spikeTime As Single = txtST.Text
+            valves(Val(ValvePropertiesBox.Tag)).Number = number
             valves(Val(ValvePropertiesBox.Tag)).Solution = txtS.Text
             ' The entered pressure is converted from the display units to PSI and rounded to two
             ' decimals before storing, e.g. 1.234 becomes "1.23" and then 1.23.
             valves(Val(ValvePropertiesBox.Tag)).Pressure = CSng(Format(convertPress(Val(txtP.Text), unitsPress, "PSI"), "#0.00"))
-            valves(Val(ValvePropertiesBox.Tag)).FlowRate = txtFlow.Text
-            valves(Val(ValvePropertiesBox.Tag)).SpikeVolt = txtSV.Text
-            valves(Val(ValvePropertiesBox.Tag)).SpikeTime = txtST.Text
+            valves(Val(ValvePropertiesBox.Tag)).FlowRate = flowRate
+            valves(Val(ValvePropertiesBox.Tag)).SpikeVolt = spikeVolt
+            valves(Val(ValvePropertiesBox.Tag)).SpikeTime = spikeTime
             ' The list index maps to syringe sizes 5, 10, 20, 30 and 60. With nothing selected
             ' (index -1) the stored size stays unchanged.
             Select Case cmbVP.SelectedIndex
@@ -73,6 +75,8 @@ Partial Public Class ValveSequenceForm
             ValvePropertiesBox.Visible = False
             drawPS()
         Catch ex As Exception
+            MsgBox("Check valve properties." & vbNewLine & "Valve number, flow rate, spike voltage and spike time must be numbers.", MsgBoxStyle.Information, "Octaflow")
+            Exit Sub
         End Try
 
         ' Update all rows and columns in the p.m. dgv where the selected

@@ -28,10 +28,11 @@ Partial Public Class ValveSequenceForm
                 ' current units.
                 StepGrid.Rows(e.RowIndex).Cells("colPressure").Value = convertPress(CSng(Val(StepGrid.Rows(e.RowIndex).Cells("colPressure").Tag)), "PSI", unitsPress)
             End If
-            ' Header clicks that change units are ignored while this flag is True. If a conversion
-            ' above throws, this line is skipped and the flag keeps its value.
-            dgvCellEditing = False
         Catch
+        Finally
+            ' Header clicks that change units are ignored while this flag is True, so it is cleared
+            ' even when a conversion above throws.
+            dgvCellEditing = False
         End Try
     End Sub
 
@@ -386,11 +387,13 @@ Partial Public Class ValveSequenceForm
     'resize events
     Private Sub spc2_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailSplitter.SizeChanged
         ' The off-screen bitmap is rebuilt at the panel's new size on every resize so that drawPS
-        ' draws at full size.
+        ' draws at full size. The old ones are released once drawPS has shown the new bitmap.
+        Dim oldBitmap As Bitmap = _psBitmap, oldGraphics As Graphics = _psGraphics, oldBuffer As Graphics = _psGraphicsBuffer
         _psBitmap = New Bitmap(MainSplitter.Panel1.ClientSize.Width, MainSplitter.Panel1.ClientSize.Height)
         _psGraphics = Graphics.FromImage(_psBitmap)
         _psGraphicsBuffer = MainSplitter.Panel1.CreateGraphics
         drawPS()
+        If oldBitmap IsNot Nothing Then oldBitmap.Dispose() : oldGraphics.Dispose() : oldBuffer.Dispose()
     End Sub
 
     Private Sub dgv1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles StepGrid.RowsAdded

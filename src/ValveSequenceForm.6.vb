@@ -41,8 +41,8 @@ Partial Public Class ValveSequenceForm
                 Dim valves(32) As Valve
                 For k As Integer = 1 To Me.valves(0).Number : valves(Me.valves(k).Number) = Me.valves(k) : Next
 
-                ' Any exception from an insert is swallowed and the steps below still run. Valve
-                ' steps need valves(1) to valves(32) and convertPress to succeed.
+                ' A valve step needs its valve in the project; without it nothing is inserted and
+                ' the user is told.
                 Try
                     Select Case insertStep
                         Case "ALT 1", "ALT 2", "ALT 3", "ALT 4"
@@ -130,12 +130,13 @@ Partial Public Class ValveSequenceForm
                             StepGrid.Rows.Insert(dgvActiveRow, StepGrid.RowCount, "OFF", valves(32).Number, valves(32).Solution, "", Format(convertPress(valves(32).Pressure, "PSI", unitsPress), "#0.00"), "", valves(32).SpikeVolt, valves(32).SpikeTime, "OFF")
                     End Select
                 Catch ex As Exception
+                    MsgBox("Valve is not currently in project." + Chr(10) + Chr(13) + "A Valve must be added to the project before it can be used.", MsgBoxStyle.Information, "Octaflow II")
+                    Exit Sub
                 End Try
 
                 ' Rows.Insert put the new row at dgvActiveRow and pushed the old row down, so this
                 ' tags the new step. The tag is the internal name, such as "WAIT FOR USER", not
-                ' the menu text. If the Insert above failed, this tags whatever row is already at
-                ' that index.
+                ' the menu text.
                 StepGrid.Rows(dgvActiveRow).Tag = insertStep
                 drawGrid()
 

@@ -57,12 +57,15 @@ Public Class frmSettings
     End Sub
 
     ''' <summary>
-    ''' A bad number makes CSng or CInt throw, so the form stays open. Settings assigned before that
-    ''' line keep their new values.
+    ''' The numbers are read first: one that is not a number is reported, the form stays open and no
+    ''' setting changes.
     ''' </summary>
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
 
         Try
+            Dim holdVolt As Single = CSng(txtHV.Text), spikeVolt As Single = CSng(txtSV.Text)
+            ' CInt rounds halves to even, so "2.5" becomes 2.
+            Dim spikeTime As Integer = CInt(txtST.Text), flushTime As Integer = CInt(txtFT.Text)
 
             My.Settings.setPressUnits = cmbPressure.Text 'psi, mbar, mm Hg, kPa
 
@@ -79,25 +82,24 @@ Public Class frmSettings
 
             End Select
 
-            ' Pressure is always stored in PSI whatever unit is shown. Val gives 0 for text that
-            ' is not a number.
-            My.Settings.setPressure = convertPress(Val(txtPress.Text), cmbPressure.Text, "PSI")
+            ' Pressure is always stored in PSI whatever unit is shown. The box is read in the
+            ' culture it was written in, and text that is not a number gives 0.
+            My.Settings.setPressure = convertPress(If(IsNumeric(txtPress.Text), CSng(txtPress.Text), 0), cmbPressure.Text, "PSI")
 
-            My.Settings.setHoldVolt = CSng(txtHV.Text)
+            My.Settings.setHoldVolt = holdVolt
 
-            My.Settings.setSpikeVolt = CSng(txtSV.Text)
+            My.Settings.setSpikeVolt = spikeVolt
 
-            ' CInt rounds halves to even, so "2.5" becomes 2.
-            My.Settings.setSpikeTime = CInt(txtST.Text)
+            My.Settings.setSpikeTime = spikeTime
 
-            My.Settings.setFlushTime = CInt(txtFT.Text)
+            My.Settings.setFlushTime = flushTime
 
             My.Settings.setDisplayMode = chkDM.Checked
 
             Me.Close()
 
         Catch
-
+            MsgBox("Check voltage and time values." & vbNewLine & "Voltages and times must be numbers.", MsgBoxStyle.Information, "Octaflow")
         End Try
 
 
@@ -106,7 +108,7 @@ Public Class frmSettings
     Private Sub cmbPressure_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbPressure.SelectedIndexChanged
         ' Convert from the unit the box showed before, then record the new unit. Updating
         ' pressUnits first would make this a same-unit conversion.
-        txtPress.Text = Format(convertPress(Val(txtPress.Text), pressUnits, cmbPressure.Text), "#0.00")
+        txtPress.Text = Format(convertPress(If(IsNumeric(txtPress.Text), CSng(txtPress.Text), 0), pressUnits, cmbPressure.Text), "#0.00")
         pressUnits = cmbPressure.Text
     End Sub
 

@@ -23,7 +23,7 @@ Public Class InstrumentTests
 
     <Fact>
     Public Sub J12_Download_SendsTheStepsAndEnablesRun()
-        ThreeSteps()
+        Dim f = ThreeSteps()
         Dim mark = Sent().Count
         Assert.Empty(Download())
         Assert.True(WaitFor(Function() Main.lblRun.Enabled))
@@ -36,6 +36,17 @@ Public Class InstrumentTests
         Assert.Equal({2, 8, 1}, steps.Take(3).Select(Function(p) CInt(p(1))))
         Assert.All(steps.Take(3), Sub(p) Assert.Equal({100, 0, 0, 0}, p.Skip(10).Take(4).Select(Function(b) CInt(b))))
         Assert.All(steps.Take(3), Sub(p) Assert.Equal(p.Take(15).Aggregate(CByte(0), Function(x, b) x Xor b), p(15)))
+
+        ' An end marked on the first step ends the run there.
+        OnUi(Sub()
+                 SequenceWindowTests.GridClick(f, 0, 3)
+                 f.mnuEndStep.PerformClick()
+             End Sub)
+        mark = Sent().Count
+        Assert.Empty(Download())
+        Assert.Equal(1, SentSince(mark).Single(Function(p) p.Length = 16 AndAlso p(0) = 7)(6))
+        Assert.True(WaitFor(Function() Main.lblRun.Enabled))
+        OnUi(Sub() f.mnuEndStep.PerformClick())
 
         ' With no instrument (unplugged, as at a start without one) the download says so.
         File.Delete(Attached)
@@ -76,18 +87,46 @@ Public Class InstrumentTests
                                 Return True
                             End Function))
         Assert.Equal({"True", "1", "True"}, OnUi(Function() {CStr(Main.TxtStartStep.Visible), Main.TxtStartStep.Text, CStr(Main.lblDownload.Enabled)}))
-        OnUi(Sub() Main.TxtStartStep.Text = "2")
+        ' A start step that is no step of the sequence is reported, and nothing is downloaded.
         Dim mark = Sent().Count
+        OnUi(Sub() Main.TxtStartStep.Text = "x")
+        Assert.Equal({"Check start step." & vbNewLine & "Start step must be a step of the sequence."}, Download())
+        Assert.DoesNotContain(SentSince(mark), Function(p) p.Length = 16 AndAlso p(0) = 7)
+        OnUi(Sub()
+                 Main.TxtStartStep.Text = "2"
+                 f.StepGrid.Rows(1).Cells("colTime").Value = "2000"
+             End Sub)
+        mark = Sent().Count
         Download()
         Assert.Equal(2, SentSince(mark).First(Function(p) p(0) = 7)(5))
         Assert.Equal("START", OnUi(Function() CStr(f.StepGrid.Rows(1).Cells("colStep").Tag)))
         Assert.True(WaitFor(Function() Main.lblRun.Enabled))
+
+        ' A step that runs past its time (here 3 s into 2000 ms) shows its time, not the countdown.
+        OnUi(Sub() Handler(Main, "lblRun_Click", Main.lblRun, EventArgs.Empty))
+        Assert.True(WaitFor(Function() USB.currentStep = 2 AndAlso CInt(Field(Main, "oldStep")) = 2))
+        OnUi(Sub() SetField(Main, "totalTime", TimeSpan.FromSeconds(3)))
+        Threading.Thread.Sleep(300)
+        Assert.Equal("2000", OnUi(Function() Main.lblTimer.Text))
 
         ' Return sends the instrument back to step 1.
         mark = Sent().Count
         OnUi(Sub() Handler(Main, "lblReturn_Click", Main.lblReturn, EventArgs.Empty))
         Assert.Contains(SentSince(mark), Function(p) p(0) = 8)
         Assert.Equal("pause", OnUi(Function() CStr(Main.lblRun.Tag)))
+
+        ' Stopped before it runs, the sequence proposes its own start step; with no sequence window
+        ' open, Stop still stops.
+        Assert.True(WaitFor(Function() USB.currentStep = 0))
+        OnUi(Sub() Handler(Main, "lblStop_Click", Main.lblStop, EventArgs.Empty))
+        Assert.Equal("2", OnUi(Function() Main.TxtStartStep.Text))
+        mark = Sent().Count
+        OnUi(Sub()
+                 f.Close()
+                 Handler(Main, "lblStop_Click", Main.lblStop, EventArgs.Empty)
+                 Handler(Main, "lblReturn_Click", Main.lblReturn, EventArgs.Empty)
+             End Sub)
+        Assert.Contains(SentSince(mark), Function(p) p(0) = 1 AndAlso (p(1) And 8) = 0)
     End Sub
 
     <Fact>
@@ -104,11 +143,30 @@ Public Class InstrumentTests
         For Each button In {Main.ValveButton16, Main.ValveButton13}
             OnUi(Sub() Handler(Main, "cmdValve_MouseDown", button, Mouse()))
             Threading.Thread.Sleep(300)
+        Next
+        ' Valve 6 closes first, while valve 3 stays open.
+        For Each button In {Main.ValveButton16, Main.ValveButton13}
             OnUi(Sub() Handler(Main, "cmdValve_MouseDown", button, Mouse()))
         Next
         Assert.Equal({"6", "Buffer", "3"}, OnUi(Function() {CStr(f.StepGrid.Rows(0).Cells("colValve").Value), CStr(f.StepGrid.Rows(0).Cells("colSolution").Value), CStr(f.StepGrid.Rows(1).Cells("colValve").Value)}))
         Assert.InRange(OnUi(Function() CInt(f.StepGrid.Rows(0).Cells("colTime").Value)), 250, 2000)
         Assert.True(OnUi(Function() Main.mnuProject.Available))
+        ' A valve held past a minute keeps the whole minute.
+        OnUi(Sub()
+                 Handler(Main, "cmdValve_MouseDown", Main.ValveButton16, Mouse())
+                 Main.recStart = Now.AddSeconds(-61.5)
+                 Handler(Main, "cmdValve_MouseDown", Main.ValveButton16, Mouse())
+             End Sub)
+        Assert.InRange(OnUi(Function() CInt(f.StepGrid.Rows(2).Cells("colTime").Value)), 61500, 63000)
+        ' Flush is recorded whatever valve opened last, here valve 1, which is not in the project.
+        Dim seen = Messages(Sub()
+                                Handler(Main, "cmdValve_MouseDown", Main.ValveButton11, Mouse())
+                                Handler(Main, "cmdValve_MouseDown", Main.ValveButton11, Mouse())
+                                Handler(Main, "cmdAccessory_Valve_MouseUp", Main.cmdFlush, Mouse())
+                                Handler(Main, "cmdAccessory_Valve_MouseUp", Main.cmdFlush, Mouse())
+                            End Sub)
+        Assert.Equal({"Valve is not currently in project." & vbLf & vbCr & "A Valve must be added to the project before it can be used."}, seen)
+        Assert.Equal("FLUSH", OnUi(Function() CStr(f.StepGrid.Rows(3).Cells("colSolution").Value)))
         ' One valve leaves the valve space; Project puts it back and leaves the other as it is.
         OnUi(Sub()
                  Main.cmdRecord.PerformClick()
@@ -118,6 +176,17 @@ Public Class InstrumentTests
              End Sub)
         Assert.Equal("OFF", OnUi(Function() CStr(Main.cmdRecord.Tag)))
         Assert.Equal({3, 6}, OnUi(Function() Enumerable.Range(1, f.valves(0).Number).Select(Function(i) f.valves(i).Number).OrderBy(Function(n) n).ToArray()))
+
+        ' With no sequence window open, a recording records nothing and Project does nothing.
+        OnUi(Sub()
+                 Main.cmdRecord.PerformClick()
+                 f.Close()
+                 Handler(Main, "cmdValve_MouseDown", Main.ValveButton16, Mouse())
+                 Handler(Main, "cmdValve_MouseDown", Main.ValveButton16, Mouse())
+                 Main.mnuProject.PerformClick()
+                 Main.cmdRecord.PerformClick()
+             End Sub)
+        Assert.Equal({"OFF", "0"}, OnUi(Function() {CStr(Main.cmdRecord.Tag), CStr(Main.ValveButton16.Tag)}))
     End Sub
 
     <Fact>
@@ -179,6 +248,22 @@ Public Class InstrumentTests
         ' Block 0 holds row 0 of the file: bytes 91 * 7 + i.
         Assert.Equal(CByte(91 * 7 Mod 256), blocks(0)(0))
         Assert.Equal({&HC3, &H6B}, SentSince(mark).Last().Select(Function(b) CInt(b)))
+        OnUi(Sub() progress.cmdOK.PerformClick())
+
+        ' A block that reads back wrong is written again.
+        Dim garbled = Path.Combine(StandIn, "garbled")
+        File.WriteAllText(garbled, "")
+        mark = Sent().Count
+        Messages(Sub() Main.mnuUF.PerformClick(), DialogResult.Yes, hex)
+        Try
+            Assert.True(WaitFor(Function() SentSince(mark).Where(Function(p) p.Length = 64).Count() >= 2))
+        Finally
+            File.Delete(garbled)
+        End Try
+        progress = OnUi(Function() Application.OpenForms.OfType(Of frmMsgBox)().Single())
+        Assert.True(WaitFor(Function() progress.Label1.Text = "Firmware has been successfully upgraded.", 60))
+        blocks = SentSince(mark).Where(Function(p) p.Length = 64).ToList()
+        Assert.Equal(blocks(0), blocks(1))
         OnUi(Sub() progress.cmdOK.PerformClick())
     End Sub
 

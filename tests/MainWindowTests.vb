@@ -116,11 +116,26 @@ Public Class MainWindowTests
         OnUi(Sub() Main.mnuSettings.PerformClick())
         Dim settings = OnUi(Function() Application.OpenForms.OfType(Of frmSettings)().Single())
         Assert.Equal({"PSI", "Milliseconds", "0.00", "12", "12", "5", "1000", "False"}, OnUi(Function() {settings.cmbPressure.Text, settings.cmbTime.Text, settings.txtPress.Text, settings.txtHV.Text, settings.txtSV.Text, settings.txtST.Text, settings.txtFT.Text, CStr(settings.chkDM.Checked)}))
+        ' A time that is no number is reported, and no setting changes.
+        Dim seen = Messages(Sub()
+                                settings.cmbTime.Text = "Seconds"
+                                settings.txtSV.Text = "15"
+                                settings.txtST.Text = "short"
+                                settings.cmdSave.PerformClick()
+                            End Sub)
+        Assert.Equal({"Check voltage and time values." & vbNewLine & "Voltages and times must be numbers."}, seen)
+        Assert.Equal({"True", "MS", "12"}, {CStr(OnUi(Function() settings.Visible)), OctaflowII64.My.Settings.setTimeUnits, CStr(OctaflowII64.My.Settings.setSpikeVolt)})
+        ' With a decimal comma the pressure is read as the box shows it.
         OnUi(Sub()
-                 settings.cmbTime.Text = "Seconds"
-                 settings.txtSV.Text = "15"
-                 settings.txtPress.Text = "2.5"
-                 settings.cmdSave.PerformClick()
+                 Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                 Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                 Try
+                     settings.txtST.Text = "5"
+                     settings.txtPress.Text = Format(2.5, "#0.00")
+                     settings.cmdSave.PerformClick()
+                 Finally
+                     Threading.Thread.CurrentThread.CurrentCulture = culture
+                 End Try
              End Sub)
         Assert.False(OnUi(Function() settings.Visible))
         Assert.Equal({"SEC", "15", "2.5"}, {OctaflowII64.My.Settings.setTimeUnits, CStr(OctaflowII64.My.Settings.setSpikeVolt), CStr(OctaflowII64.My.Settings.setPressure)})

@@ -72,6 +72,29 @@ Public Class ManualTests
         OnUi(Sub() Handler(Main, "Form1_KeyDown", Main, Key(Keys.Escape)))
         Assert.Equal("0", OnUi(Function() CStr(Main.ValveButton23.Tag)))
         Assert.Contains(SentSince(mark), Function(p) p(0) = 8)
+        ' After Escape no valve counts as open: the pressure switch then sends 0 PSI (count 12) ...
+        OnUi(Sub()
+                 Main.TxtPressSet.Text = "5.00"
+                 Main.cmdPress.Tag = "off"
+                 Main.cmdPress.PerformClick()
+                 Valve(Main.ValveButton11)
+                 Handler(Main, "Form1_KeyDown", Main, Key(Keys.Escape))
+                 Main.cmdPress.PerformClick()
+             End Sub)
+        Assert.Equal({12, 0}, LastValvePacket(mark).Skip(10).Take(2).Select(Function(b) CInt(b)))
+        ' ... and none as latched: the valve latched before Escape opens again.
+        OnUi(Sub()
+                 Main.cmdLatch.PerformClick()
+                 Valve(Main.ValveButton12)
+                 Handler(Main, "Form1_KeyDown", Main, Key(Keys.Escape))
+                 Valve(Main.ValveButton12)
+             End Sub)
+        Assert.Equal({"1", "Valves LATCHED"}, OnUi(Function() {CStr(Main.ValveButton12.Tag), Main.cmdLatch.ToolTipText}))
+        OnUi(Sub()
+                 Main.cmdLatch.PerformClick()
+                 Main.cmdLatch.PerformClick()
+             End Sub)
+        Fresh()
         OnUi(Sub() Main.lblBank2.PerformClick())
         Assert.Equal("0", OnUi(Function() CStr(Main.ManifoldToolStrip.Tag)))
 
@@ -164,6 +187,12 @@ Public Class ManualTests
         Assert.Equal({"on", "True", "START", "0 : 05 : 00", "True"}, OnUi(Function() {CStr(Main.cmdClean.Tag), CStr(Main.cmdCleanRun.Visible), Main.cmdCleanRun.Text, Main.txtClean.Text, CStr(Main.txtClean.TextBox.ClientSize.Width > TextRenderer.MeasureText(Main.txtClean.Text, Main.txtClean.TextBox.Font).Width)}))
         OnUi(Sub()
                  Main.txtClean.Text = "0:00:02"
+                 Handler(Main, "txtClean_KeyDown", Main.txtClean, Key(Keys.Return))
+             End Sub)
+        Assert.Equal({0, 0, 2}, {OctaflowII64.My.Settings.setCleanHRS, OctaflowII64.My.Settings.setCleanMIN, OctaflowII64.My.Settings.setCleanSEC})
+        ' A duration without two colons is not taken.
+        OnUi(Sub()
+                 Main.txtClean.Text = "5:00"
                  Handler(Main, "txtClean_KeyDown", Main.txtClean, Key(Keys.Return))
              End Sub)
         Assert.Equal({0, 0, 2}, {OctaflowII64.My.Settings.setCleanHRS, OctaflowII64.My.Settings.setCleanMIN, OctaflowII64.My.Settings.setCleanSEC})

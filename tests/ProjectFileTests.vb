@@ -152,5 +152,15 @@ Old note
         NewSequence()
         Assert.Empty(Messages(Sub() Main.mnuSave.PerformClick(), file:=untitled))
         Assert.True(File.Exists(untitled))
+
+        ' A project that cannot be written is reported.
+        OctaflowII64.My.Settings.setLastFileUsed = Path.Combine(StandIn, "gone", "project.oct")
+        Assert.Equal({"File could not be saved."}, Messages(Sub() Main.cmdSave.PerformClick()))
+        ' With no sequence window there is nothing to save.
+        Fresh()
+        Assert.Empty(Messages(Sub()
+                                  Main.cmdSave.PerformClick()
+                                  Main.mnuSave.PerformClick()
+                              End Sub))
     End Sub
 End Class

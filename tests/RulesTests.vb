@@ -135,7 +135,8 @@ Public Class RulesTests
         Dim f = Grid({"", "0", "", "1", "12"},
                      {"", "3", "40000000", "1", "12"},
                      {"WAIT FOR USER", "N/A", "", "1", "N/A"},
-                     {"", "3", "5", "-1", "2"})
+                     {"", "3", "5", "-1", "2"},
+                     {"", "3", "5", "25", "30"})
         OnUi(Sub() f.StepGrid.Rows(3).Cells("colSpikeTime").Value = "150")
         Dim seen = Messages(Sub() Handler(Main, "checkErrors"))
         Assert.Equal({"Check valve numbers." & vbNewLine & "Valve number must be between 1 and 32.",
@@ -143,9 +144,12 @@ Public Class RulesTests
                       "Check valve on times." & vbNewLine & "Maximum on times are limited t0 10 hours.",
                       "Check pressure values." & vbNewLine & "Pressure values must be greater than zero.",
                       "Check spike voltage values." & vbNewLine & "Spike volatage must be between 3 and 22 VDC.",
-                      "Check spike time values." & vbNewLine & "Maximum spike time is limited to 100 ms."}, seen)
+                      "Check spike time values." & vbNewLine & "Maximum spike time is limited to 100 ms.",
+                      "Check pressure values." & vbNewLine & "Maximum pressure is limited to 20 PSI.",
+                      "Check spike voltage values." & vbNewLine & "Spike volatage must be between 3 and 22 VDC."}, seen)
         Assert.True(OnUi(Function() CBool(Field(Main, "gridError"))))
-        Grid({"", "3", "5", "1", "12"}, {"WAIT", "N/A", "N/A", "1", "N/A"})
+        ' Steps with no spike, and a valve step with none ("---"), pass.
+        Grid({"", "3", "5", "1", "---"}, {"WAIT", "N/A", "N/A", "1", "N/A"}, {"ALT 2", "N/A", "100", "", "N/A"})
         Assert.Empty(Messages(Sub() Handler(Main, "checkErrors")))
         Assert.False(OnUi(Function() CBool(Field(Main, "gridError"))))
     End Sub

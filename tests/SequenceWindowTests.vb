@@ -12,7 +12,7 @@ Public Class SequenceWindowTests
         Return CStr("" & f.StepGrid.Rows(row).Cells(column).Value)
     End Function
 
-    Private Shared Sub GridClick(f As ValveSequenceForm, row As Integer, column As Integer, Optional x As Integer = 5, Optional button As MouseButtons = MouseButtons.Left)
+    Friend Shared Sub GridClick(f As ValveSequenceForm, row As Integer, column As Integer, Optional x As Integer = 5, Optional button As MouseButtons = MouseButtons.Left)
         Dim e As New DataGridViewCellMouseEventArgs(column, row, x, 5, Mouse(button, x, 5))
         Handler(f, "dgv1_CellMouseDown", f.StepGrid, e)
         Handler(f, "dgv1_CellMouseUp", f.StepGrid, e)
@@ -78,6 +78,12 @@ Public Class SequenceWindowTests
             Assert.True(moved.X < p.X)
             Assert.Equal(Reservoir, OnUi(Function() Pixel(f, moved.X + 20, 170)))
             OnUi(Sub() f.ValueScrollBar.Value = 0)
+
+            ' A resize draws on a new bitmap and lets the old one go.
+            Dim before = OnUi(Function() f.MainSplitter.Panel1.BackgroundImage)
+            OnUi(Sub() f.Width += 40)
+            Assert.NotSame(before, OnUi(Function() f.MainSplitter.Panel1.BackgroundImage))
+            Assert.Throws(Of ArgumentException)(Function() before.Width)
         Finally
             OnUi(Sub() solution.Remove())
         End Try
@@ -125,6 +131,20 @@ Public Class SequenceWindowTests
              End Sub)
         Assert.Equal({"False", "Saline"}, OnUi(Function() {CStr(f.ValvePropertiesBox.Visible), f.valves(1).Solution}))
 
+        ' A number that is no number is reported, and the valve keeps all its values.
+        Dim seen = Messages(Sub()
+                                f.mnuProperties.PerformClick()
+                                f.ValveNameBox.Text = "7"
+                                f.txtS.Text = "Saline X"
+                                CType(Field(f, "txtFlow"), TextBox).Text = "fast"
+                                f.cmdSave.PerformClick()
+                                f.ValveNameBox.Text = ""
+                                CType(Field(f, "txtFlow"), TextBox).Text = "0"
+                                f.cmdSave.PerformClick()
+                            End Sub)
+        Assert.Equal(2, seen.Count)
+        Assert.All(seen, Sub(m) Assert.Equal("Check valve properties." & vbNewLine & "Valve number, flow rate, spike voltage and spike time must be numbers.", m))
+        Assert.Equal({"True", "4:Saline"}, OnUi(Function() {CStr(f.ValvePropertiesBox.Visible), f.valves(1).Number & ":" & f.valves(1).Solution}))
         OnUi(Sub()
                  f.mnuProperties.PerformClick()
                  f.ValveNameBox.Text = "9"
@@ -152,6 +172,13 @@ Public Class SequenceWindowTests
                  f.mnuDeleteValve.PerformClick()
              End Sub)
         Assert.Equal(0, OnUi(Function() f.valves(0).Number))
+
+        ' A pressure unit from a project file, such as atm, names the pressure box.
+        OnUi(Sub()
+                 f.unitsPress = "atm"
+                 f.mnuProperties.PerformClick()
+             End Sub)
+        Assert.Equal("Pressure (atm)", OnUi(Function() f.Label3.Text))
     End Sub
 
     <Fact>
@@ -204,6 +231,15 @@ Public Class SequenceWindowTests
                  f.mnuInsertRow.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Valve 9").PerformClick()
              End Sub)
         Assert.Equal({"9", "Nine", "Valve 9"}, OnUi(Function() {Cell(f, 1, "colValve"), Cell(f, 1, "colSolution"), CStr(f.StepGrid.Rows(1).Tag)}))
+        ' Valve 9 gone from the valve space, its item inserts nothing and says why.
+        Dim seen = Messages(Sub()
+                                f.ValveContextMenu.Tag = 2
+                                f.mnuDeleteValve.PerformClick()
+                                GridClick(f, 0, 3)
+                                f.mnuInsertRow.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Valve 9").PerformClick()
+                            End Sub)
+        Assert.Equal({"Valve is not currently in project." & vbLf & vbCr & "A Valve must be added to the project before it can be used."}, seen)
+        Assert.Equal({"", "Valve 9", "3"}, OnUi(Function() {"" & f.StepGrid.Rows(0).Tag, CStr(f.StepGrid.Rows(1).Tag), CStr(f.StepGrid.RowCount - 1)}))
         OnUi(Sub()
                  For Each pause In {1, 2}
                      GridClick(f, 1, 3)

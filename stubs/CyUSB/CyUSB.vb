@@ -5,10 +5,10 @@
 ' holds a file named "attached"; without it no device is listed. Each OUT transfer adds a line of
 ' hex bytes to "sent.log" in that folder. While a file named "silent" is there as well, the
 ' instrument takes OUT transfers but answers no IN transfer; while a file named "garbled" is there,
-' it echoes downloaded steps with their byte 1 inverted; while a file named "slow" is there, it
-' takes 50 ms instead of 1 ms to answer a command. Its answers are computed from what
-' the program sends: status, download echoes, the run of the downloaded steps, the serial number
-' and the firmware block exchange.
+' it echoes downloaded steps with their byte 1 inverted and reads firmware blocks back with their
+' first byte inverted; while a file named "slow" is there, it takes 50 ms instead of 1 ms to
+' answer a command. Its answers are computed from what the program sends: status, download
+' echoes, the run of the downloaded steps, the serial number and the firmware block exchange.
 
 Public Delegate Sub App_PnP_Callback(pnpEvent As IntPtr, hRemovedDevice As IntPtr)
 
@@ -25,12 +25,15 @@ End Class
 
 Public Class USBDeviceList
     Private ReadOnly devices As New List(Of CyUSBDevice)
+    ' The list made last: only it reports plugging, as a program holds one list at a time.
+    Private Shared newest As USBDeviceList
 
     Public Sub New(deviceMask As Byte)
+        newest = Me
         Add()
     End Sub
 
-    ''' <summary>While this list lives, creating or deleting "attached" calls the callback.</summary>
+    ''' <summary>While this is the newest list, creating or deleting "attached" calls the callback.</summary>
     Public Sub New(deviceMask As Byte, callback As App_PnP_Callback)
         Me.New(deviceMask)
         Dim watcher As New Thread(Sub()
@@ -38,11 +41,11 @@ Public Class USBDeviceList
                                       Do
                                           Thread.Sleep(250)
                                           Dim now As Boolean = StandIn.Attached
-                                          If now <> was Then
+                                          If now <> was AndAlso newest Is Me Then
                                               was = now
                                               callback(If(now, CyConst.DBT_DEVICEARRIVAL, CyConst.DBT_DEVICEREMOVECOMPLETE), New IntPtr(1))
                                           End If
-                                      Loop
+                                      Loop While newest Is Me
                                   End Sub)
         watcher.IsBackground = True
         watcher.Start()
@@ -300,6 +303,7 @@ Friend Module StandIn
             back(0) = &H27
             back(1) = &HB4
             Array.Copy(firmwareBlock, 16 * firmwareStage, back, 2, 16)
+            If firmwareStage = 0 AndAlso File.Exists(Path.Combine(Folder, "garbled")) Then back(2) = CByte(back(2) Xor &HFF)
             Reply(back)
         Else
             Reply(&HF8, &H83)
