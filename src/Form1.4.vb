@@ -130,7 +130,7 @@ Partial Public Class Form1
             f.Show()
             Dim s = objReader.ReadLine
 
-            ' The "Verx64" header line is read and consumed; OFD1_FileOk sends older files
+            ' The "Verx64" header line is read and consumed; OpenDialog_FileOk sends older files
             ' without it to convertFile.
             Select Case s
                 Case "Verx64"
@@ -703,7 +703,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub OFD1_FileOk(sender As Object, e As ComponentModel.CancelEventArgs) Handles OpenDialog.FileOk
+    Private Sub OpenDialog_FileOk(sender As Object, e As ComponentModel.CancelEventArgs) Handles OpenDialog.FileOk
         ' One dialog serves both project open and firmware upgrade. Its Title decides which one
         ' runs.
         If OpenDialog.Title = "Open Project" Then
@@ -725,7 +725,7 @@ Partial Public Class Form1
 
 
 
-    Private Sub SFD1_FileOk(sender As Object, e As ComponentModel.CancelEventArgs) Handles SaveDialog.FileOk
+    Private Sub SaveDialog_FileOk(sender As Object, e As ComponentModel.CancelEventArgs) Handles SaveDialog.FileOk
         saveProject(SaveDialog.FileName)
         My.Settings.setLastFileUsed = SaveDialog.FileName
     End Sub

@@ -1,7 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub lblKnob_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KnobPanel.MouseMove
+    Private Sub KnobPanel_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KnobPanel.MouseMove
         Static PreviousKnobAngle As Single = 0.0
         Static PressValue As Single
         Static KnobDotX, KnobDotY As Integer
@@ -55,7 +55,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub txtPressSetUpDown_textchanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtPressSetUpDown.ValueChanged
+    Private Sub TxtPressSetUpDown_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtPressSetUpDown.ValueChanged
         Static PressSetValue As Single
         Try
             pressChangedByKnobArrow = True
@@ -95,7 +95,7 @@ Partial Public Class Form1
     ''' Pressure reaches the controller only when the left button is released, not during the drag,
     ''' and only while cmdPress.Tag is "on".
     ''' </summary>
-    Private Sub lblKnob_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KnobPanel.MouseUp
+    Private Sub KnobPanel_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KnobPanel.MouseUp
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
 
             Dim fwtAverage As Single = convertPress(Val(TxtPressSet.Text), pressUnits, "PSI")

@@ -12,7 +12,7 @@ Partial Public Class Form1
     ''' Cycles the pressure unit PSI → mmHg → mbar → kPa → PSI on each click, converting the active
     ''' sequence window, the live reading and the set point from the unit being left.
     ''' </summary>
-    Private Sub lblP1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P1Button.Click
+    Private Sub P1Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles P1Button.Click
 
         Dim frmPchild As ValveSequenceForm
         frmPchild = ActiveMdiChild
@@ -539,7 +539,7 @@ Partial Public Class Form1
     Private Sub lblReturn_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblReturn.MouseUp
         Me.lblReturn.Image = New Bitmap(Assembly.GetExecutingAssembly().GetManifestResourceStream("OctaflowII64.fastforward32a.bmp"))
     End Sub
-    Private Sub cmd11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValveButton11.Click
+    Private Sub ValveButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValveButton11.Click
 
     End Sub
 

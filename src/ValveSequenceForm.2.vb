@@ -1,7 +1,7 @@
 Partial Public Class ValveSequenceForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub SplitContainer1_Panel1_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MainSplitter.Panel1.MouseUp
+    Private Sub MainSplitter_Panel1_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MainSplitter.Panel1.MouseUp
 
         Dim f As Integer = 0
 
@@ -121,18 +121,18 @@ Partial Public Class ValveSequenceForm
         End If
     End Sub
 
-    Private Sub SplitContainer1_Panel1_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles MainSplitter.Paint
+    Private Sub MainSplitter_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles MainSplitter.Paint
         ' Keeps pnlR 10 pixels from the right edge whenever the panel repaints.
         pnlR.Left = MainSplitter.Panel1.Width - pnlR.Width - 10
 
         Call drawGrid()
     End Sub
 
-    Private Sub spc1_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles MainSplitter.PreviewKeyDown
+    Private Sub MainSplitter_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles MainSplitter.PreviewKeyDown
 
     End Sub
 
-    Private Sub spc1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MainSplitter.Resize
+    Private Sub MainSplitter_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MainSplitter.Resize
         'for double buffer
         _psBitmap = New Bitmap(MainSplitter.Panel1.ClientSize.Width, MainSplitter.Panel1.ClientSize.Height)
         _psGraphics = Graphics.FromImage(_psBitmap)
@@ -141,18 +141,18 @@ Partial Public Class ValveSequenceForm
         _psGraphicsBuffer = MainSplitter.Panel1.CreateGraphics
     End Sub
 
-    Private Sub frmPM_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub ValveSequenceForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Unit changes apply only while this window is open, so both flags are cleared on close.
         Form1.changePressUnits = False
         Form1.changeTimeUnits = False
     End Sub
 
-    Private Sub frmPM_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
+    Private Sub ValveSequenceForm_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
         ' Registers this window as the active one when it gains focus.
         Form1.frmPMActive = Me
     End Sub
 
-    Private Sub frmPM_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub ValveSequenceForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
     End Sub
 End Class

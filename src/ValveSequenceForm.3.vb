@@ -4,7 +4,7 @@ Partial Public Class ValveSequenceForm
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub frmPM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ValveSequenceForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Reset the header slot so the valve count starts at zero before any valve is added.
         valves(0) = New Valve()
@@ -281,7 +281,7 @@ Partial Public Class ValveSequenceForm
     End Sub
 
 
-    Private Sub cmsPS_Opening(sender As Object, e As CancelEventArgs) Handles ValveContextMenu.Opening
+    Private Sub ValveContextMenu_Opening(sender As Object, e As CancelEventArgs) Handles ValveContextMenu.Opening
         Dim tmpVNoffset2 As Integer
 
         tmpVNoffset2 = DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100
@@ -356,7 +356,7 @@ Partial Public Class ValveSequenceForm
         End With
     End Sub
 
-    Private Sub txtVNum_KeyDown(sender As Object, e As KeyEventArgs) Handles ValveNumberBox.KeyDown
+    Private Sub ValveNumberBox_KeyDown(sender As Object, e As KeyEventArgs) Handles ValveNumberBox.KeyDown
         Try
 
             Select Case e.KeyCode

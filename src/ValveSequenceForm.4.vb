@@ -4,7 +4,7 @@ Partial Public Class ValveSequenceForm
     ''' <summary>
     ''' Runs on every repaint, not only at startup, so drawPS is called each time the form redraws.
     ''' </summary>
-    Private Sub frmPM_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub ValveSequenceForm_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         'Paints form upon startup
         drawPS()
     End Sub
@@ -264,11 +264,11 @@ Partial Public Class ValveSequenceForm
         Next
     End Sub
 
-    Private Sub dgv1_CellBeginEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles StepGrid.CellBeginEdit
+    Private Sub StepGrid_CellBeginEdit(sender As Object, e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles StepGrid.CellBeginEdit
         dgvCellEditing = True
     End Sub
 
-    Private Sub dgv1_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid.CellContentClick
+    Private Sub StepGrid_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid.CellContentClick
         ' The clicked cell takes the text and colours of a new button cell. (Given to the Cells
         ' indexer, the cell itself would be inserted beside the old one under Mono.)
         Dim btn As New DataGridViewButtonCell

@@ -5,7 +5,7 @@ Partial Public Class ValveSequenceForm
     Private Const NUMBER_OF_ROWS_TO_ALLOW As Integer = 254
 
 #Region "Data Grid View Control"
-    Private Sub dgv1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid.CellEndEdit
+    Private Sub StepGrid_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid.CellEndEdit
         Try
             If e.ColumnIndex = StepGrid.Columns("colTime").Index Then
                 Select Case unitsTime
@@ -36,7 +36,7 @@ Partial Public Class ValveSequenceForm
         End Try
     End Sub
 
-    Private Sub dgv1_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid.CellMouseDown
+    Private Sub StepGrid_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid.CellMouseDown
         Try
             ' The mouse-down cell is compared with the mouse-up cell, so a pending insert happens
             ' only when the press and release land on the same cell.
@@ -47,7 +47,7 @@ Partial Public Class ValveSequenceForm
             ' Header-row presses (index -1) are recorded above but change nothing else.
             If e.RowIndex < 0 Then Exit Sub
             ' Mono's grid moves the selection on a press of any button; the selection under a right
-            ' click is kept, as under .NET, and dgv1_CellMouseUp restores it.
+            ' click is kept, as under .NET, and StepGrid_CellMouseUp restores it.
             rightClickSelection = If(e.Button = Windows.Forms.MouseButtons.Right AndAlso e.ColumnIndex >= 0 AndAlso StepGrid(e.ColumnIndex, e.RowIndex).Selected, StepGrid.SelectedCells.Cast(Of DataGridViewCell)().ToArray(), Nothing)
 
             ' The ALT tag holds a bit mask of the alternate valves as text and is read back with
@@ -143,7 +143,7 @@ Partial Public Class ValveSequenceForm
         End Try
     End Sub
 
-    Private Sub dgv1_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid.CellMouseUp
+    Private Sub StepGrid_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid.CellMouseUp
         Dim selCellCount As Integer
         Dim selColIndex(), selRowIndex() As Integer
 
@@ -233,7 +233,7 @@ Partial Public Class ValveSequenceForm
         End Try
     End Sub
 
-    Private Sub dgv1_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid.ColumnHeaderMouseClick
+    Private Sub StepGrid_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid.ColumnHeaderMouseClick
         'change units for column header click
         Try
             ' Units are not switched while a cell is being edited.
@@ -371,7 +371,7 @@ Partial Public Class ValveSequenceForm
         drawGrid()
     End Sub
 
-    Private Sub cmsStep_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles StepContextMenu.Opening
+    Private Sub StepContextMenu_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles StepContextMenu.Opening
         ' An LPCount of 0 means no loop is defined, so only Add is offered.
         If seqData.LPCount = 0 Then
             mnuEditLoop.Visible = False
@@ -385,7 +385,7 @@ Partial Public Class ValveSequenceForm
     End Sub
 
     'resize events
-    Private Sub spc2_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailSplitter.SizeChanged
+    Private Sub DetailSplitter_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DetailSplitter.SizeChanged
         ' The off-screen bitmap is rebuilt at the panel's new size on every resize so that drawPS
         ' draws at full size. The old ones are released once drawPS has shown the new bitmap.
         Dim oldBitmap As Bitmap = _psBitmap, oldGraphics As Graphics = _psGraphics, oldBuffer As Graphics = _psGraphicsBuffer
@@ -396,7 +396,7 @@ Partial Public Class ValveSequenceForm
         If oldBitmap IsNot Nothing Then oldBitmap.Dispose() : oldGraphics.Dispose() : oldBuffer.Dispose()
     End Sub
 
-    Private Sub dgv1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles StepGrid.RowsAdded
+    Private Sub StepGrid_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles StepGrid.RowsAdded
         seqData.StepCount += 1
         ' A count above 1 means at least one real step exists besides the placeholder row.
         If StepGrid.RowCount > 1 Then Form1.lblDownload.Enabled = True
@@ -406,7 +406,7 @@ Partial Public Class ValveSequenceForm
 
     End Sub
 
-    Private Sub txtVNum_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValveNumberBox.MouseDown
+    Private Sub ValveNumberBox_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValveNumberBox.MouseDown
     End Sub
 
 

@@ -140,11 +140,11 @@ Partial Public Class ValveSequenceForm
 
     End Sub
 #Region "colPressVisual"
-    Private Sub sb1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValueScrollBar.ValueChanged
+    Private Sub ValueScrollBar_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValueScrollBar.ValueChanged
         drawPS()
     End Sub
 
-    Private Sub frmPM_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
+    Private Sub ValveSequenceForm_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
         ' The bitmap and graphics are rebuilt to the panel's new client size after each resize.
         ' pnlR is kept 5 pixels from Panel1's right edge.
         _psBitmap = New Bitmap(MainSplitter.Panel1.ClientSize.Width, MainSplitter.Panel1.ClientSize.Height)                      'Initialize PS bitmap
@@ -233,7 +233,7 @@ Partial Public Class ValveSequenceForm
 
     End Sub
 
-    Private Sub dgv1_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles StepGrid.RowsRemoved
+    Private Sub StepGrid_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles StepGrid.RowsRemoved
         ' Below two rows the download, run, stop and return controls on Form1 are disabled.
         ' Nothing here enables them again.
         If StepGrid.RowCount < 2 Then
@@ -380,7 +380,7 @@ Partial Public Class ValveSequenceForm
         drawValve("Unknown")
     End Sub
 
-    Private Sub dgv1_CellStateChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellStateChangedEventArgs) Handles StepGrid.CellStateChanged
+    Private Sub StepGrid_CellStateChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellStateChangedEventArgs) Handles StepGrid.CellStateChanged
         ' Selecting a cell outside the column of the last entry in SelectedCells clears the whole
         ' selection. This keeps a multi-cell selection inside one column for the delete and
         ' set-rows commands.
@@ -430,12 +430,12 @@ Partial Public Class ValveSequenceForm
     ''' <summary>
     ''' Stores the grab point inside the box so later moves keep that point under the cursor.
     ''' </summary>
-    Private Sub gbxVP_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValvePropertiesBox.MouseDown
+    Private Sub ValvePropertiesBox_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValvePropertiesBox.MouseDown
         PropertyBox_Drag = True
         DragOffset.X = e.X
         DragOffset.Y = e.Y
     End Sub
-    Private Sub gbxVP_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValvePropertiesBox.MouseMove
+    Private Sub ValvePropertiesBox_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValvePropertiesBox.MouseMove
         If PropertyBox_Drag Then
             ' e is relative to the box, so the box moves by the distance from the grab point. The
             ' box follows the cursor and the offset stays the same during the drag.
@@ -443,7 +443,7 @@ Partial Public Class ValveSequenceForm
             drawPS()
         End If
     End Sub
-    Private Sub gbxVP_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValvePropertiesBox.MouseUp
+    Private Sub ValvePropertiesBox_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ValvePropertiesBox.MouseUp
         PropertyBox_Drag = False
     End Sub
 

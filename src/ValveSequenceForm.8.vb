@@ -4,7 +4,7 @@ Partial Public Class ValveSequenceForm
     ''' <summary>
     ''' Paints the valve space (MainSplitter.Panel1) through the double buffer: the background, then
     ''' for each valve its reservoir picture, its number centred on the point that
-    ''' SplitContainer1_Panel1_MouseUp hit-tests and its solution under the number. The valve of the
+    ''' MainSplitter_Panel1_MouseUp hit-tests and its solution under the number. The valve of the
     ''' step that runs is filled with brhFluid.
     ''' </summary>
     Sub drawPS()
@@ -47,7 +47,7 @@ Partial Public Class ValveSequenceForm
 
     ''' <summary>
     ''' Offers the number box for one more valve where it will be drawn; its Tag carries the
-    ''' solution that addValve gives the valve once Enter is pressed (txtVNum_KeyDown).
+    ''' solution that addValve gives the valve once Enter is pressed (ValveNumberBox_KeyDown).
     ''' </summary>
     Sub drawValve(solution As String)
         Dim next0 As Integer = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100 + valves(0).Number * (StatusLabel.Width + vnSPACE)

@@ -1,5 +1,5 @@
 Public Class frmAbout
-    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmAbout_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
 
         ' Command 10 requests the serial number; readSN makes the reader thread copy bytes 1 to 10

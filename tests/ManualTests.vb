@@ -149,8 +149,8 @@ Public Class ManualTests
         Assert.Equal("5.25", OnUi(Function() Main.TxtPressSet.Text))
         ' A knob drag changes the set point; its release sends command 3.
         OnUi(Sub()
-                 Handler(Main, "lblKnob_MouseMove", Main.KnobPanel, Mouse(MouseButtons.Left, 41, 80))
-                 Handler(Main, "lblKnob_MouseUp", Main.KnobPanel, Mouse(MouseButtons.Left, 41, 80))
+                 Handler(Main, "KnobPanel_MouseMove", Main.KnobPanel, Mouse(MouseButtons.Left, 41, 80))
+                 Handler(Main, "KnobPanel_MouseUp", Main.KnobPanel, Mouse(MouseButtons.Left, 41, 80))
              End Sub)
         Dim knob = OnUi(Function() Val(Main.TxtPressSet.Text))
         Assert.Equal(0.05, Math.Abs(knob - 5.25), 2)

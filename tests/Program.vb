@@ -165,14 +165,14 @@ Friend Module Program
 
     Friend Sub ClickValve(f As ValveSequenceForm, slot As Integer, Optional button As MouseButtons = MouseButtons.Left, Optional below As Integer = 0)
         Dim p = ValvePoint(f, slot)
-        Handler(f, "SplitContainer1_Panel1_MouseUp", f.MainSplitter.Panel1, Mouse(button, p.X, p.Y + below))
+        Handler(f, "MainSplitter_Panel1_MouseUp", f.MainSplitter.Panel1, Mouse(button, p.X, p.Y + below))
     End Sub
 
     ''' <summary>Adds a valve as a user does: Add Valve (or a library solution), its number, Enter.</summary>
     Friend Sub AddValve(f As ValveSequenceForm, number As Integer, Optional solution As String = Nothing)
         If solution Is Nothing Then Handler(f, "lblAddValve_Click", f, EventArgs.Empty) Else f.drawValve(solution)
         f.ValveNumberBox.Text = number
-        Handler(f, "txtVNum_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
+        Handler(f, "ValveNumberBox_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
     End Sub
 
     Friend Function TempFile(extension As String, Optional text As String = Nothing) As String

@@ -14,8 +14,8 @@ Public Class SequenceWindowTests
 
     Friend Shared Sub GridClick(f As ValveSequenceForm, row As Integer, column As Integer, Optional x As Integer = 5, Optional button As MouseButtons = MouseButtons.Left)
         Dim e As New DataGridViewCellMouseEventArgs(column, row, x, 5, Mouse(button, x, 5))
-        Handler(f, "dgv1_CellMouseDown", f.StepGrid, e)
-        Handler(f, "dgv1_CellMouseUp", f.StepGrid, e)
+        Handler(f, "StepGrid_CellMouseDown", f.StepGrid, e)
+        Handler(f, "StepGrid_CellMouseUp", f.StepGrid, e)
     End Sub
 
     ''' <summary>A click on a cell as the grid itself takes it, through its own mouse handling.</summary>
@@ -49,9 +49,9 @@ Public Class SequenceWindowTests
             Assert.NotEqual(Reservoir, OnUi(Function() Pixel(f, p.X - 20, 170)))
             Dim seen = Messages(Sub()
                                     f.ValveNumberBox.Text = "40"
-                                    Handler(f, "txtVNum_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
+                                    Handler(f, "ValveNumberBox_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
                                     f.ValveNumberBox.Text = "5"
-                                    Handler(f, "txtVNum_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
+                                    Handler(f, "ValveNumberBox_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
                                 End Sub)
             Assert.Equal({"Valve numbers must be between 1 and 32."}, seen)
             Assert.Equal({"5:Unknown"}, OnUi(Function() {f.valves(1).Number & ":" & f.valves(1).Solution}))
@@ -63,9 +63,9 @@ Public Class SequenceWindowTests
                                 Handler(Main, "tvSL_NodeMouseClick", Main.tvSL, New TreeNodeMouseClickEventArgs(solution, MouseButtons.Left, 1, 0, 0))
                                 Assert.Equal("Saline", f.ValveNumberBox.Tag)
                                 f.ValveNumberBox.Text = "5"
-                                Handler(f, "txtVNum_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
+                                Handler(f, "ValveNumberBox_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
                                 f.ValveNumberBox.Text = "3"
-                                Handler(f, "txtVNum_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
+                                Handler(f, "ValveNumberBox_KeyDown", f.ValveNumberBox, Key(Keys.Enter))
                             End Sub)
             Assert.Equal({"Valve number already in use by" & vbCrLf & "Unknown"}, seen)
             Assert.Equal({"3:Saline", "5:Unknown"}, OnUi(Function() {f.valves(1).Number & ":" & f.valves(1).Solution, f.valves(2).Number & ":" & f.valves(2).Solution}))
@@ -161,9 +161,9 @@ Public Class SequenceWindowTests
         ' The properties box is dragged by the mouse.
         Dim start = OnUi(Function() f.ValvePropertiesBox.Location)
         OnUi(Sub()
-                 Handler(f, "gbxVP_MouseDown", f.ValvePropertiesBox, Mouse(MouseButtons.Left, 5, 5))
-                 Handler(f, "gbxVP_MouseMove", f.ValvePropertiesBox, Mouse(MouseButtons.Left, 25, 15))
-                 Handler(f, "gbxVP_MouseUp", f.ValvePropertiesBox, Mouse(MouseButtons.Left, 25, 15))
+                 Handler(f, "ValvePropertiesBox_MouseDown", f.ValvePropertiesBox, Mouse(MouseButtons.Left, 5, 5))
+                 Handler(f, "ValvePropertiesBox_MouseMove", f.ValvePropertiesBox, Mouse(MouseButtons.Left, 25, 15))
+                 Handler(f, "ValvePropertiesBox_MouseUp", f.ValvePropertiesBox, Mouse(MouseButtons.Left, 25, 15))
              End Sub)
         Assert.Equal(New Drawing.Point(start.X + 20, start.Y + 10), OnUi(Function() f.ValvePropertiesBox.Location))
 
@@ -273,8 +273,8 @@ Public Class SequenceWindowTests
 
         ' Loops: by dragging in the Step column, then OK; edit; remove.
         OnUi(Sub()
-                 Handler(f, "dgv1_CellMouseDown", f.StepGrid, New DataGridViewCellMouseEventArgs(0, 0, 5, 5, Mouse()))
-                 Handler(f, "dgv1_CellMouseUp", f.StepGrid, New DataGridViewCellMouseEventArgs(0, 1, 5, 5, Mouse()))
+                 Handler(f, "StepGrid_CellMouseDown", f.StepGrid, New DataGridViewCellMouseEventArgs(0, 0, 5, 5, Mouse()))
+                 Handler(f, "StepGrid_CellMouseUp", f.StepGrid, New DataGridViewCellMouseEventArgs(0, 1, 5, 5, Mouse()))
                  CType(Field(f, "txtLC"), TextBox).Text = "3"
                  CType(Field(f, "cmdOK"), Button).PerformClick()
              End Sub)
@@ -284,7 +284,7 @@ Public Class SequenceWindowTests
         OnUi(Sub()
                  CType(Field(f, "Button1"), Button).PerformClick()
                  Menu(f, "mnuRemoveLoop").PerformClick()
-                 Handler(f, "cmsStep_Opening", Field(f, "StepContextMenu"), New ComponentModel.CancelEventArgs())
+                 Handler(f, "StepContextMenu_Opening", Field(f, "StepContextMenu"), New ComponentModel.CancelEventArgs())
              End Sub)
         Assert.Equal({"0", "0", "0", "True"}, OnUi(Function() {CStr(f.seqData.LPStart), CStr(f.seqData.LPEnd), CStr(f.seqData.LPCount), CStr(Menu(f, "mnuAddLoop").Available)}))
 
@@ -314,7 +314,7 @@ Public Class SequenceWindowTests
                  ClickValve(f, 1)
                  Handler(f, "lblFlush_MouseUp", Field(f, "lblFlush"), Mouse())
              End Sub)
-        Dim click = Sub(row As Integer, column As String) Handler(f, "dgv1_CellContentClick", f.StepGrid, New DataGridViewCellEventArgs(f.StepGrid.Columns(column).Index, row))
+        Dim click = Sub(row As Integer, column As String) Handler(f, "StepGrid_CellContentClick", f.StepGrid, New DataGridViewCellEventArgs(f.StepGrid.Columns(column).Index, row))
         OnUi(Sub()
                  click(0, "colSYNC")
                  click(0, "colFLUSH")
@@ -332,7 +332,7 @@ Public Class SequenceWindowTests
         Assert.True(OnUi(Function() f.StepGrid.GetCellDisplayRectangle(alt, 0, False).Right <= f.StepGrid.ClientSize.Width))
         Dim tags As New List(Of String)
         For Each x In {5, 15, 30, 40, 5}
-            OnUi(Sub() Handler(f, "dgv1_CellMouseDown", f.StepGrid, New DataGridViewCellMouseEventArgs(alt, 0, x, 5, Mouse(MouseButtons.Left, x, 5))))
+            OnUi(Sub() Handler(f, "StepGrid_CellMouseDown", f.StepGrid, New DataGridViewCellMouseEventArgs(alt, 0, x, 5, Mouse(MouseButtons.Left, x, 5))))
             tags.Add(OnUi(Function() Trim(f.StepGrid.Rows(0).Cells("colALT").Tag)))
         Next
         Assert.Equal({"32", "96", "97", "99", "67"}, tags)
@@ -349,7 +349,7 @@ Public Class SequenceWindowTests
                  f.StepGrid.Rows(0).Cells("colPressure").Value = "5.00"
                  Main.TxtPressSet.Text = "5.00"
              End Sub)
-        Dim header = Sub(column As String) Handler(f, "dgv1_ColumnHeaderMouseClick", f.StepGrid, New DataGridViewCellMouseEventArgs(f.StepGrid.Columns(column).Index, -1, 5, 5, Mouse()))
+        Dim header = Sub(column As String) Handler(f, "StepGrid_ColumnHeaderMouseClick", f.StepGrid, New DataGridViewCellMouseEventArgs(f.StepGrid.Columns(column).Index, -1, 5, 5, Mouse()))
         Dim times As New List(Of String)
         For Each i In {1, 2, 3}
             OnUi(Sub() header("colTime"))
