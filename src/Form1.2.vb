@@ -375,24 +375,24 @@ Partial Public Class Form1
         USB.bufferOUT(9) = 0.15 * spike_volt * 255 / 4.5
 
         'update pressure set point to pressure controller
-        Dim press1 As Single
-        press1 = convertPress(press, "PSI", "PSI")
-        Dim pp As Integer
+        Dim psi As Single
+        psi = convertPress(press, "PSI", "PSI")
+        Dim pressureCode As Integer
         ' The calibration is a cubic below 3 PSI and linear above, each after an offset. For
         ' example, 1 PSI gives 46, 0 gives 12, and 5 gives 173.
-        If press1 < 3 Then
-            press1 = press1 + 0.15
-            pp = Int(3.14077 * press1 ^ 3 - 15.1164 * press1 ^ 2 + 48.6084 * press1 + 5.34311)
+        If psi < 3 Then
+            psi = psi + 0.15
+            pressureCode = Int(3.14077 * psi ^ 3 - 15.1164 * psi ^ 2 + 48.6084 * psi + 5.34311)
         Else
-            press1 = press1 + 0.12
-            pp = Int(35.0528 * press1 - 6.24004)
+            psi = psi + 0.12
+            pressureCode = Int(35.0528 * psi - 6.24004)
         End If
         ' The set point is clamped to 0-1000. The 1000 cap is reached near 28.6 PSI.
-        If pp < 0 Then pp = 0
-        If pp > 1000 Then pp = 1000
+        If pressureCode < 0 Then pressureCode = 0
+        If pressureCode > 1000 Then pressureCode = 1000
         ' The value is sent low byte first. For example, 1000 is sent as 232, then 3.
-        USB.bufferOUT(10) = pp Mod 256
-        USB.bufferOUT(11) = Int(pp / 256)
+        USB.bufferOUT(10) = pressureCode Mod 256
+        USB.bufferOUT(11) = Int(pressureCode / 256)
 
         USB.sendOutput()
 

@@ -258,14 +258,14 @@ Partial Public Class Form1
                     If cmdLatch.ToolTipText = "Valves LATCHED" Then
                         ' The valve number is read from the seventh character of the tooltip
                         ' onward. Val gives 0 if that part is not numeric.
-                        val1 = Val(Trim(Mid(ts.ToolTipText, 7)))
+                        pressedValve = Val(Trim(Mid(ts.ToolTipText, 7)))
                         ' turn off all valves
                         turnValvesOff()
 
                         ' Pressing the valve that is already latched leaves every valve closed,
                         ' and lastValve 0 then means none is latched. Pressure is kept only if
                         ' cmdPress is "on".
-                        If val1 = lastValve Then ' turn off last valve and return to first latched valve
+                        If pressedValve = lastValve Then ' turn off last valve and return to first latched valve
 
 
                             If cmdPress.Tag = "on" Then
@@ -290,7 +290,7 @@ Partial Public Class Form1
                                 setPress = convertPress(Val(TxtPressSet.Text), pressUnits, "PSI")
                                 pressUpdateEnable = True
                             End If
-                            lastValve = val1
+                            lastValve = pressedValve
                         End If
 
                     ElseIf cmdLatch.ToolTipText = "Valves UNLATCHED" Then
@@ -393,11 +393,11 @@ Partial Public Class Form1
 
             ' The valve number comes from the seventh tooltip character onward, as in the key
             ' path.
-            val1 = Val(Trim(Mid(ts.ToolTipText, 7)))
+            pressedValve = Val(Trim(Mid(ts.ToolTipText, 7)))
             ' turn off all valves
             turnValvesOff()
 
-            If val1 = lastValve Then ' turn off last valve and return to first latched valve
+            If pressedValve = lastValve Then ' turn off last valve and return to first latched valve
 
 
                 If cmdPress.Tag = "on" Then
@@ -420,7 +420,7 @@ Partial Public Class Form1
                     setPress = convertPress(Val(TxtPressSet.Text), pressUnits, "PSI")
                     pressUpdateEnable = True
                 End If
-                lastValve = val1
+                lastValve = pressedValve
             End If
 
         ElseIf cmdLatch.ToolTipText = "Valves UNLATCHED" Then
@@ -632,11 +632,11 @@ Partial Public Class Form1
         Dim fs As TextReader
         Dim tn As New TreeNode
         Dim InLine As String
-        Dim a, b, c, d, i As Integer
+        Dim a, b, c, level, i As Integer
         Dim fName As String
-        Dim TagInfo, Level As String
+        Dim nodeText, nodeTag As String
 
-        d = 0
+        level = 0
         fName = Application.UserAppDataPath.ToString
         Try
             ' Any failure to open, not only a missing file, overwrites the file with three
@@ -659,31 +659,31 @@ Partial Public Class Form1
         For x = 0 To i - 1
             InLine = fs.ReadLine()
             ' Splits on the first and last colon. For " 1:Buffer: pH 7:solution" this gives level
-            ' 1, text "Buffer: pH 7" in TagInfo, and tag "solution" in Level.
+            ' 1, text "Buffer: pH 7" in nodeText, and tag "solution" in nodeTag.
             a = InStr(InLine, ":")
             b = InStrRev(InLine, ":")
-            d = Val(Mid(InLine, 1, a - 1))
-            TagInfo = Mid(InLine, a + 1, b - a - 1)
-            Level = Mid(InLine, b + 1)
-            Select Case d
+            level = Val(Mid(InLine, 1, a - 1))
+            nodeText = Mid(InLine, a + 1, b - a - 1)
+            nodeTag = Mid(InLine, b + 1)
+            Select Case level
                 Case 0
-                    tvSL.Nodes.Add("", TagInfo)
+                    tvSL.Nodes.Add("", nodeText)
                     tn = tvSL.Nodes(tvSL.Nodes.Count - 1)
-                ' A level-d node is added under the last node at depth d-1, reached by following
+                ' A node is added under the last node one level up, reached by following
                 ' last children down from the last root. This works only for the pre-order the
                 ' save writes.
                 Case Is >= 1
                     tn = tvSL.Nodes(tvSL.Nodes.Count - 1)
-                    For k = 1 To d - 1
+                    For k = 1 To level - 1
                         tn = tn.Nodes(tn.Nodes.Count - 1)
                     Next
-                    tn.Nodes.Add("", TagInfo)
+                    tn.Nodes.Add("", nodeText)
                     tn = tn.Nodes(tn.Nodes.Count - 1)
             End Select
 
-            tn.Tag = Level
+            tn.Tag = nodeTag
             ' Tag "group" uses images 0 and 1, and any other tag uses image 2 for both states.
-            If Level = "group" Then
+            If nodeTag = "group" Then
                 tn.ImageIndex = 0
                 tn.SelectedImageIndex = 1
             Else

@@ -204,54 +204,54 @@ Partial Public Class Form1
                     f.StepGrid.Rows.Item(nm).Cells("colSYNC").Style.ForeColor = Color.Black
                 End If
 
-                Dim alt1 As Integer
-                Dim a1 As Integer
+                Dim altCode As Integer
+                Dim altImage As Integer
                 ' Val turns a blank or non-numeric line into 0 instead of throwing, so a bad ALT
                 ' line shows the first image.
-                alt1 = CInt(Val(objReader.ReadLine))
+                altCode = CInt(Val(objReader.ReadLine))
                 ' This maps a stored ALT code to its image index. Codes 0-3, 64-67, 32-35 and
                 ' 96-99 give indexes 0-15, with the middle two entries of each group swapped. For
                 ' example, 66 gives 5 and 33 gives 10. This table is the inverse of the one in
                 ' convertFile.
-                Select Case alt1
+                Select Case altCode
                     Case 0
-                        a1 = 0
+                        altImage = 0
                     Case 2
-                        a1 = 1
+                        altImage = 1
                     Case 1
-                        a1 = 2
+                        altImage = 2
                     Case 3
-                        a1 = 3
+                        altImage = 3
                     Case 64
-                        a1 = 4
+                        altImage = 4
                     Case 66
-                        a1 = 5
+                        altImage = 5
                     Case 65
-                        a1 = 6
+                        altImage = 6
                     Case 67
-                        a1 = 7
+                        altImage = 7
                     Case 32
-                        a1 = 8
+                        altImage = 8
                     Case 34
-                        a1 = 9
+                        altImage = 9
                     Case 33
-                        a1 = 10
+                        altImage = 10
                     Case 35
-                        a1 = 11
+                        altImage = 11
                     Case 96
-                        a1 = 12
+                        altImage = 12
                     Case 98
-                        a1 = 13
+                        altImage = 13
                     Case 97
-                        a1 = 14
+                        altImage = 14
                     Case 99
-                        a1 = 15
+                        altImage = 15
 
                 End Select
                 ' Str puts a leading space before non-negative numbers, so 66 is stored and saved
                 ' as " 66". Val on the next load skips that space.
-                f.StepGrid.Rows.Item(nm).Cells("colALT").Tag = Str(alt1)
-                f.StepGrid.Rows.Item(nm).Cells("colALT").Value = f.AltImageList.Images(a1)
+                f.StepGrid.Rows.Item(nm).Cells("colALT").Tag = Str(altCode)
+                f.StepGrid.Rows.Item(nm).Cells("colALT").Value = f.AltImageList.Images(altImage)
 
                 k = objReader.ReadLine '7/31/23
 
@@ -431,82 +431,82 @@ Partial Public Class Form1
 
 
     Private Sub saveProject(fn As String)
-        Dim File As TextWriter
-        Dim X As ValveSequenceForm
+        Dim objWriter As TextWriter
+        Dim f As ValveSequenceForm
 
-        X = ActiveMdiChild
+        f = ActiveMdiChild
         Try
 
-            File = System.IO.File.CreateText(fn)
+            objWriter = System.IO.File.CreateText(fn)
 
             ' This header lets openProject tell this layout apart from the older one handled by
             ' convertFile.
-            File.Write("Verx64" & vbCrLf)
-            File.WriteLine(X.unitsPress)
-            File.WriteLine(X.unitsTime)
-            File.WriteLine(X.unitsFlow)
-            File.WriteLine(X.tubingSize)
+            objWriter.Write("Verx64" & vbCrLf)
+            objWriter.WriteLine(f.unitsPress)
+            objWriter.WriteLine(f.unitsTime)
+            objWriter.WriteLine(f.unitsFlow)
+            objWriter.WriteLine(f.tubingSize)
 
             ' One row is left out of the count, so the last grid row is never written. The loop
             ' below writes exactly this many steps.
-            X.seqData.StepCount = X.StepGrid.RowCount - 1
-            File.WriteLine(X.seqData.StepCount)
-            File.WriteLine(X.seqData.LPCount)
-            File.WriteLine(X.seqData.LPStart)
-            File.WriteLine(X.seqData.LPEnd)
-            File.WriteLine(X.seqData.StartStep)
-            File.WriteLine(X.seqData.EndStep)
+            f.seqData.StepCount = f.StepGrid.RowCount - 1
+            objWriter.WriteLine(f.seqData.StepCount)
+            objWriter.WriteLine(f.seqData.LPCount)
+            objWriter.WriteLine(f.seqData.LPStart)
+            objWriter.WriteLine(f.seqData.LPEnd)
+            objWriter.WriteLine(f.seqData.StartStep)
+            objWriter.WriteLine(f.seqData.EndStep)
 
 
             Dim i As Integer
-            For i = 0 To X.seqData.StepCount - 1
+            For i = 0 To f.seqData.StepCount - 1
 
-                File.WriteLine(X.StepGrid.Rows(i).Tag)
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colValve").Value)
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colSolution").Value)
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colTime").Value)
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colPressure").Value)
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colFlow").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Tag)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colValve").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colSolution").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colTime").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colPressure").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colFlow").Value)
 
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colSpikeVolt").Value)
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colSpikeTime").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colSpikeVolt").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colSpikeTime").Value)
                 ' SYNC and FLUSH are written as their cell text, ON or OFF. The ALT value written
                 ' is the Tag code, not the image.
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colSYNC").Value)
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colALT").Tag) '7/31
-                File.WriteLine(X.StepGrid.Rows(i).Cells("colFLUSH").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colSYNC").Value)
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colALT").Tag) '7/31
+                objWriter.WriteLine(f.StepGrid.Rows(i).Cells("colFLUSH").Value)
 
             Next
 
 
             ' The valve count goes before the entries, matching the valves(0) header that
             ' openProject reads back.
-            File.WriteLine(X.valves(0).Number)
+            objWriter.WriteLine(f.valves(0).Number)
 
             Dim m As Integer
 
-            For m = 1 To X.valves(0).Number
+            For m = 1 To f.valves(0).Number
 
-                File.WriteLine(X.valves(m).Number)
-                File.WriteLine(X.valves(m).Solution)
-                File.WriteLine(X.valves(m).SpikeVolt)
-                File.WriteLine(X.valves(m).SpikeTime)
-                File.WriteLine(X.valves(m).HoldVolt)
-                File.WriteLine(X.valves(m).Pressure)
-                File.WriteLine(X.valves(m).FlowRate)
-                File.WriteLine(X.valves(m).Syringe)
+                objWriter.WriteLine(f.valves(m).Number)
+                objWriter.WriteLine(f.valves(m).Solution)
+                objWriter.WriteLine(f.valves(m).SpikeVolt)
+                objWriter.WriteLine(f.valves(m).SpikeTime)
+                objWriter.WriteLine(f.valves(m).HoldVolt)
+                objWriter.WriteLine(f.valves(m).Pressure)
+                objWriter.WriteLine(f.valves(m).FlowRate)
+                objWriter.WriteLine(f.valves(m).Syringe)
 
             Next
 
             ' The notes must stay the final field, because the reader takes everything to the end
             ' of the file as notes.
-            File.Write(X.rtbNotes.Text)
+            objWriter.Write(f.rtbNotes.Text)
 
-            File.Dispose()
-            File = Nothing
+            objWriter.Dispose()
+            objWriter = Nothing
 
             My.Settings.setLastFileUsed = fn
-            X.Text = "Octaflow - " & fn
+            f.Text = "Octaflow - " & fn
 
             SaveDialog.Tag = SaveDialog.FileName
             'should already have all settings from the new one
@@ -514,7 +514,7 @@ Partial Public Class Form1
 
         Catch
             ' A failed write is reported, and the file is let go of.
-            If File IsNot Nothing Then File.Dispose()
+            If objWriter IsNot Nothing Then objWriter.Dispose()
             MsgBox("File could not be saved.", MsgBoxStyle.Information, "Octaflow")
         End Try
 
@@ -579,27 +579,27 @@ Partial Public Class Form1
 
             '5/14/15 IIa update in 4/13 older version
             'alt valve update alt1,2,3,4
-            Dim synadd As Integer = 0
+            Dim altBits As Integer = 0
 
             ' The four old ALT flags are read as bits worth 8, 4, 2 and 1, so True, False, True,
             ' True gives 11.
             If Trim(objReader.ReadLine) = "True" Then
-                synadd = synadd + 8
+                altBits = altBits + 8
 
             End If
 
             If objReader.ReadLine = "True" Then
-                synadd = synadd + 4
+                altBits = altBits + 4
 
             End If
 
             If objReader.ReadLine = "True" Then
-                synadd = synadd + 2
+                altBits = altBits + 2
 
             End If
 
             If objReader.ReadLine = "True" Then
-                synadd = synadd + 1
+                altBits = altBits + 1
 
             End If
 
@@ -607,7 +607,7 @@ Partial Public Class Form1
 
             ' This turns the bit sum into the stored ALT code. It is the inverse of the table in
             ' openProject, so 11 becomes 35, which openProject shows as image 11.
-            Select Case synadd
+            Select Case altBits
                 Case 0
                     altCode = 0
                 Case 1

@@ -12,10 +12,10 @@ Partial Public Class Form1
         ActiveSequenceForm.seqData.StartStep = 0
         ActiveSequenceForm.seqData.EndStep = 0
 
-        Dim pValue1 As Integer
+        Dim code As Integer
         Dim dr1 As New DataGridViewRow
-        Dim fValue2 As Single
-        Dim presstemp1 As Long
+        Dim psi As Single
+        Dim stepTime As Long
 
 
         'clear download data
@@ -37,73 +37,73 @@ Partial Public Class Form1
             ' Valve numbers 1-32 each set one bit in one of bytes 1-4, eight valves per byte. The
             ' bit order differs per group. For example, valve 10 gives byte 2 = &H8. Any other
             ' value leaves bytes 1-4 at zero.
-            Dim lValue As Double = Val(dr1.Cells("colValve").Value)
-            If lValue = 1 Then
+            Dim valveNumber As Double = Val(dr1.Cells("colValve").Value)
+            If valveNumber = 1 Then
                 DownLoadData(counter, 1) = &H2S
-            ElseIf lValue = 2 Then
+            ElseIf valveNumber = 2 Then
                 DownLoadData(counter, 1) = &H8S
-            ElseIf lValue = 3 Then
+            ElseIf valveNumber = 3 Then
                 DownLoadData(counter, 1) = &H1S
-            ElseIf lValue = 4 Then
+            ElseIf valveNumber = 4 Then
                 DownLoadData(counter, 1) = &H4S
-            ElseIf lValue = 5 Then
+            ElseIf valveNumber = 5 Then
                 DownLoadData(counter, 1) = &H10S
-            ElseIf lValue = 6 Then
+            ElseIf valveNumber = 6 Then
                 DownLoadData(counter, 1) = &H80S
-            ElseIf lValue = 7 Then
+            ElseIf valveNumber = 7 Then
                 DownLoadData(counter, 1) = &H20S
-            ElseIf lValue = 8 Then
+            ElseIf valveNumber = 8 Then
                 DownLoadData(counter, 1) = &H40S
 
-            ElseIf lValue = 9 Then
+            ElseIf valveNumber = 9 Then
                 DownLoadData(counter, 2) = &H2S
-            ElseIf lValue = 10 Then
+            ElseIf valveNumber = 10 Then
                 DownLoadData(counter, 2) = &H8S
-            ElseIf lValue = 11 Then
+            ElseIf valveNumber = 11 Then
                 DownLoadData(counter, 2) = &H1S
-            ElseIf lValue = 12 Then
+            ElseIf valveNumber = 12 Then
                 DownLoadData(counter, 2) = &H4S
-            ElseIf lValue = 13 Then
+            ElseIf valveNumber = 13 Then
                 DownLoadData(counter, 2) = &H20S
-            ElseIf lValue = 14 Then
+            ElseIf valveNumber = 14 Then
                 DownLoadData(counter, 2) = &H80S
-            ElseIf lValue = 15 Then
+            ElseIf valveNumber = 15 Then
                 DownLoadData(counter, 2) = &H40S
-            ElseIf lValue = 16 Then
+            ElseIf valveNumber = 16 Then
                 DownLoadData(counter, 2) = &H10S
 
-            ElseIf lValue = 17 Then
+            ElseIf valveNumber = 17 Then
                 DownLoadData(counter, 3) = &H80S
-            ElseIf lValue = 18 Then
+            ElseIf valveNumber = 18 Then
                 DownLoadData(counter, 3) = &H2S
-            ElseIf lValue = 19 Then
+            ElseIf valveNumber = 19 Then
                 DownLoadData(counter, 3) = &H8S
-            ElseIf lValue = 20 Then
+            ElseIf valveNumber = 20 Then
                 DownLoadData(counter, 3) = &H1S
-            ElseIf lValue = 21 Then
+            ElseIf valveNumber = 21 Then
                 DownLoadData(counter, 3) = &H4S
-            ElseIf lValue = 22 Then
+            ElseIf valveNumber = 22 Then
                 DownLoadData(counter, 3) = &H20S
-            ElseIf lValue = 23 Then
+            ElseIf valveNumber = 23 Then
                 DownLoadData(counter, 3) = &H40S
-            ElseIf lValue = 24 Then
+            ElseIf valveNumber = 24 Then
                 DownLoadData(counter, 3) = &H10S
 
-            ElseIf lValue = 25 Then
+            ElseIf valveNumber = 25 Then
                 DownLoadData(counter, 4) = &H40S
-            ElseIf lValue = 26 Then
+            ElseIf valveNumber = 26 Then
                 DownLoadData(counter, 4) = &H2S
-            ElseIf lValue = 27 Then
+            ElseIf valveNumber = 27 Then
                 DownLoadData(counter, 4) = &H8S
-            ElseIf lValue = 28 Then
+            ElseIf valveNumber = 28 Then
                 DownLoadData(counter, 4) = &H1S
-            ElseIf lValue = 29 Then
+            ElseIf valveNumber = 29 Then
                 DownLoadData(counter, 4) = &H4S
-            ElseIf lValue = 30 Then
+            ElseIf valveNumber = 30 Then
                 DownLoadData(counter, 4) = &H80S
-            ElseIf lValue = 31 Then
+            ElseIf valveNumber = 31 Then
                 DownLoadData(counter, 4) = &H20S
-            ElseIf lValue = 32 Then
+            ElseIf valveNumber = 32 Then
                 DownLoadData(counter, 4) = &H10S
             End If
 
@@ -112,8 +112,8 @@ Partial Public Class Form1
                 DownLoadData(counter, 5) = 250
                 DownLoadData(counter, 6) = 20
             Else
-                pValue1 = calculateVolt(Val(dr1.Cells("colSpikeVolt").Value))
-                DownLoadData(counter, 5) = pValue1
+                code = calculateVolt(Val(dr1.Cells("colSpikeVolt").Value))
+                DownLoadData(counter, 5) = code
                 DownLoadData(counter, 6) = Val(dr1.Cells("colSpikeTime").Value)
             End If
             If Val(dr1.Cells("colValve").Value) < 31 Then
@@ -131,37 +131,37 @@ Partial Public Class Form1
                 ' The pressure is converted to PSI and then to an instrument code by a two-part
                 ' fit. Below 3 PSI it uses a cubic, so 1 PSI becomes 1.15 and gives code 46.
                 ' Otherwise it is linear, so 5 PSI becomes 5.12 and gives code 173.
-                fValue2 = convertPress(Val(dr1.Cells("colPressure").Value), ActiveSequenceForm.unitsPress, "PSI")
-                If fValue2 < 3 Then
-                    fValue2 += 0.15
-                    pValue1 = Int(3.14077 * (fValue2 ^ 3) - 15.1164 * (fValue2 ^ 2) + 48.6084 * fValue2 + 5.34311)
+                psi = convertPress(Val(dr1.Cells("colPressure").Value), ActiveSequenceForm.unitsPress, "PSI")
+                If psi < 3 Then
+                    psi += 0.15
+                    code = Int(3.14077 * (psi ^ 3) - 15.1164 * (psi ^ 2) + 48.6084 * psi + 5.34311)
                 Else
-                    fValue2 += 0.12
-                    pValue1 = Int(35.0528 * fValue2 - 6.24004)
+                    psi += 0.12
+                    code = Int(35.0528 * psi - 6.24004)
                 End If
 
                 ' The offset is subtracted before clamping, so the result always stays within
                 ' 0-1000.
-                pValue1 -= My.Settings.setPOffset
-                If pValue1 < 0 Then pValue1 = 0
-                If pValue1 > 1000 Then pValue1 = 1000
+                code -= My.Settings.setPOffset
+                If code < 0 Then code = 0
+                If code > 1000 Then code = 1000
                 ' An entered zero overrides the fit and the offset.
-                If Val(dr1.Cells("colPressure").Value) = 0 Then pValue1 = 1
+                If Val(dr1.Cells("colPressure").Value) = 0 Then code = 1
                 ' The code is sent low byte first. For example, 1000 gives 232, 3.
-                DownLoadData(counter, 8) = pValue1 Mod 256
-                DownLoadData(counter, 9) = Int(pValue1 / 256)
+                DownLoadData(counter, 8) = code Mod 256
+                DownLoadData(counter, 9) = Int(code / 256)
             End If
 
             ' The step time is split into four bytes, lowest first, in bytes 10-13. For example,
             ' 70000 gives 112, 17, 1, 0.
-            presstemp1 = convertTime(dr1.Cells("colTime").Value, ActiveSequenceForm.unitsTime)
-            DownLoadData(counter, 10) = presstemp1 Mod 256
-            presstemp1 = Int(presstemp1 / 256)
-            DownLoadData(counter, 11) = presstemp1 Mod 256
-            presstemp1 = Int(presstemp1 / 256)
-            DownLoadData(counter, 12) = presstemp1 Mod 256
-            presstemp1 = Int(presstemp1 / 256)
-            DownLoadData(counter, 13) = presstemp1
+            stepTime = convertTime(dr1.Cells("colTime").Value, ActiveSequenceForm.unitsTime)
+            DownLoadData(counter, 10) = stepTime Mod 256
+            stepTime = Int(stepTime / 256)
+            DownLoadData(counter, 11) = stepTime Mod 256
+            stepTime = Int(stepTime / 256)
+            DownLoadData(counter, 12) = stepTime Mod 256
+            stepTime = Int(stepTime / 256)
+            DownLoadData(counter, 13) = stepTime
 
             ' The low nibble of byte 14 holds the wait kind, 1-4. PAUSE clears bytes 0-7 but
             ' leaves the nibble at 0, so the idle pass below does not touch PAUSE steps. Its
@@ -279,11 +279,11 @@ Partial Public Class Form1
         lblTimer.Text = "000"
     End Sub
     Private Sub tmrSequence_Tick(sender As Object, e As EventArgs) Handles tmrSequence.Tick
-        ' These statics persist across ticks. KnobColor holds the running row's own color so it
+        ' These statics persist across ticks. rowColor holds the running row's own color so it
         ' can be restored when the step changes.
         Static UnitsChanged As Boolean = False
-        Static KnobColor As Color = Color.White
-        Static _staticText As String = ""
+        Static rowColor As Color = Color.White
+        Static timerText As String = ""
         Static _staticToggle As Boolean = False
         Label3.Text = timeUnits
         lblRun.Enabled = sequenceEN And Not StopTag
@@ -297,9 +297,9 @@ Partial Public Class Form1
 
             ' Errors here, such as a step outside the grid, are swallowed so the tick continues.
             Try
-                If oldStep > 0 And oldStep < frmPMActive.StepGrid.Rows.Count Then frmPMActive.StepGrid.Rows(oldStep - 1).DefaultCellStyle.BackColor = KnobColor
+                If oldStep > 0 And oldStep < frmPMActive.StepGrid.Rows.Count Then frmPMActive.StepGrid.Rows(oldStep - 1).DefaultCellStyle.BackColor = rowColor
                 If currentStep > 0 Then
-                    KnobColor = frmPMActive.StepGrid.Rows(currentStep - 1).DefaultCellStyle.BackColor
+                    rowColor = frmPMActive.StepGrid.Rows(currentStep - 1).DefaultCellStyle.BackColor
                     frmPMActive.StepGrid.Rows(currentStep - 1).DefaultCellStyle.BackColor = Color.LightBlue
                     oldStep = currentStep
                     RemainingTime = TimeSpan.FromMilliseconds(convertTime(frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value, frmPMActive.unitsTime))
@@ -318,14 +318,14 @@ Partial Public Class Form1
         End If
 
         ' "overrun" means show the countdown. Any other value is shown as is.
-        _staticText = "overrun"
+        timerText = "overrun"
 
         If lblRun.Tag = "play" Then
             elapsedTime = totalTime.Add(Now.Subtract(startTime))
             If currentStep > 0 And currentStep < frmPMActive.StepGrid.RowCount Then
                 ' When this holds, the label shows the row's entered time text instead of the
                 ' countdown.
-                If elapsedTime.TotalMilliseconds > convertTime(frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value, frmPMActive.unitsTime) Then _staticText = frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value
+                If elapsedTime.TotalMilliseconds > convertTime(frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value, frmPMActive.unitsTime) Then timerText = frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value
                 RemainingTime = TimeSpan.FromMilliseconds(convertTime(frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value, frmPMActive.unitsTime) - elapsedTime.TotalMilliseconds)
                 ' Only flush rows clamp at zero. Other rows can show a negative remainder.
                 If frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colFlush").Value = "ON" Then
@@ -338,7 +338,7 @@ Partial Public Class Form1
             If TRIGGER = &H0S Then
                 lblTimer.Font = timerFont1
                 lblTimer.ForeColor = Color.Black
-                If _staticText = "overrun" Then
+                If timerText = "overrun" Then
                     Select Case timeUnits
                         Case "MS"
                             ' "#000" pads to three digits. For example, 7.4 s shows "007".
@@ -349,7 +349,7 @@ Partial Public Class Form1
                             lblTimer.Text = Format(RemainingTime.TotalMinutes, "#000")
                     End Select
                 Else
-                    lblTimer.Text = _staticText
+                    lblTimer.Text = timerText
                 End If
 
             Else

@@ -98,36 +98,36 @@ Partial Public Class Form1
     Private Sub KnobPanel_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KnobPanel.MouseUp
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
 
-            Dim fwtAverage As Single = convertPress(Val(TxtPressSet.Text), pressUnits, "PSI")
-            Dim fwtIntAverage As Integer
+            Dim psi As Single = convertPress(Val(TxtPressSet.Text), pressUnits, "PSI")
+            Dim pressureCode As Integer
 
             'Adjustment for the solenoid valve that depends on the pressure set
-            If fwtAverage < 3 Then
-                fwtAverage = fwtAverage + 0.15
-                fwtIntAverage = Int(3.14077 * fwtAverage ^ 3 - 15.1164 * fwtAverage ^ 2 + 48.6084 * fwtAverage + 5.34311)
+            If psi < 3 Then
+                psi = psi + 0.15
+                pressureCode = Int(3.14077 * psi ^ 3 - 15.1164 * psi ^ 2 + 48.6084 * psi + 5.34311)
             Else
-                fwtAverage = fwtAverage + 0.12
-                fwtIntAverage = Int(35.0528 * fwtAverage - 6.24004)
+                psi = psi + 0.12
+                pressureCode = Int(35.0528 * psi - 6.24004)
             End If
 
             ' The offset from settings is subtracted before clamping, so a large offset can only
             ' pull the count down to 0.
-            fwtIntAverage -= My.Settings.setPOffset
+            pressureCode -= My.Settings.setPOffset
 
             ' The count is held to 0..1000, so it always fits the two-byte field sent below.
-            If fwtIntAverage < 0 Then fwtIntAverage = 0 'offset
-            If fwtIntAverage > 1000 Then fwtIntAverage = 1000
+            If pressureCode < 0 Then pressureCode = 0 'offset
+            If pressureCode > 1000 Then pressureCode = 1000
 
             ' Without this a zero setpoint still yields a positive count: at 0 PSI the curve is
             ' evaluated at 0.15 and gives Int(12.30) = 12 before the offset.
-            If Val(TxtPressSet.Text) = 0 Then fwtIntAverage = 0
+            If Val(TxtPressSet.Text) = 0 Then pressureCode = 0
 
             If cmdPress.Tag = "on" Then
 
                 ' Command 3 carries the count low byte first: 348 goes out as 92, 1.
                 bufferOUT(0) = 3    'Pressure
-                bufferOUT(1) = fwtIntAverage Mod 256
-                bufferOUT(2) = Int(fwtIntAverage / 256)
+                bufferOUT(1) = pressureCode Mod 256
+                bufferOUT(2) = Int(pressureCode / 256)
                 sendOutput()
 
             End If
@@ -144,8 +144,8 @@ Partial Public Class Form1
                 ' The net value is unchanged, but the two assignments raise the scroll bar's
                 ' ValueChanged twice. If the value is already at Maximum, the first assignment
                 ' throws and the Catch skips the rest.
-                childForm.ValueScrollBar.Value += 1
-                childForm.ValueScrollBar.Value -= 1
+                childForm.ValveScrollBar.Value += 1
+                childForm.ValveScrollBar.Value -= 1
             End If
 
 
@@ -280,53 +280,53 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cmdAccessory_Valve_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdFlush.MouseUp, cmdALT1.MouseUp, cmdALT2.MouseUp, cmdALT3.MouseUp, cmdALT4.MouseUp
-        Dim fwtName As String
-        Dim fwtCmd As New ToolStripButton()
-        Dim fwtPressSet As Single
+        Dim imageName As String
+        Dim button As New ToolStripButton()
+        Dim setPress As Single
 
-        fwtCmd = sender
+        button = sender
         ' Dropping the three-letter prefix makes cmdFlush load "OctaflowII64.Flush2.png" when on
         ' and "OctaflowII64.Flush.png" when off.
-        fwtName = fwtCmd.Name.Substring(3)
+        imageName = button.Name.Substring(3)
 
-        If fwtCmd.Tag = "0" Then
-            fwtCmd.Tag = "1"
-            fwtCmd.Image = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("OctaflowII64." & fwtName + "2.png"))
-            If fwtCmd.Name.ToString.Contains("Flush") = True Then
-                fwtCmd.ToolTipText = "Flush ON"
+        If button.Tag = "0" Then
+            button.Tag = "1"
+            button.Image = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("OctaflowII64." & imageName + "2.png"))
+            If button.Name.ToString.Contains("Flush") = True Then
+                button.ToolTipText = "Flush ON"
             End If
-            If fwtCmd.Name.ToString.Contains("ALT1") = True Then
-                fwtCmd.ToolTipText = "ALT 1 ON"
+            If button.Name.ToString.Contains("ALT1") = True Then
+                button.ToolTipText = "ALT 1 ON"
             End If
-            If fwtCmd.Name.ToString.Contains("ALT2") = True Then
-                fwtCmd.ToolTipText = "ALT 2 ON"
+            If button.Name.ToString.Contains("ALT2") = True Then
+                button.ToolTipText = "ALT 2 ON"
             End If
-            If fwtCmd.Name.ToString.Contains("ALT3") = True Then
-                fwtCmd.ToolTipText = "ALT 3 ON"
+            If button.Name.ToString.Contains("ALT3") = True Then
+                button.ToolTipText = "ALT 3 ON"
             End If
-            If fwtCmd.Name.ToString.Contains("ALT4") = True Then
-                fwtCmd.ToolTipText = "ALT 4 ON"
+            If button.Name.ToString.Contains("ALT4") = True Then
+                button.ToolTipText = "ALT 4 ON"
             End If
             ' BackValveCount goes up and down with each accessory toggle here.
             BackValveCount += 1
 
         Else
-            fwtCmd.Tag = "0"
-            fwtCmd.Image = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("OctaflowII64." & fwtName + ".png"))
-            If fwtCmd.Name.ToString.Contains("Flush") = True Then
-                fwtCmd.ToolTipText = "Flush OFF"
+            button.Tag = "0"
+            button.Image = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream("OctaflowII64." & imageName + ".png"))
+            If button.Name.ToString.Contains("Flush") = True Then
+                button.ToolTipText = "Flush OFF"
             End If
-            If fwtCmd.Name.ToString.Contains("ALT1") = True Then
-                fwtCmd.ToolTipText = "ALT 1 OFF"
+            If button.Name.ToString.Contains("ALT1") = True Then
+                button.ToolTipText = "ALT 1 OFF"
             End If
-            If fwtCmd.Name.ToString.Contains("ALT2") = True Then
-                fwtCmd.ToolTipText = "ALT 2 OFF"
+            If button.Name.ToString.Contains("ALT2") = True Then
+                button.ToolTipText = "ALT 2 OFF"
             End If
-            If fwtCmd.Name.ToString.Contains("ALT3") = True Then
-                fwtCmd.ToolTipText = "ALT 3 OFF"
+            If button.Name.ToString.Contains("ALT3") = True Then
+                button.ToolTipText = "ALT 3 OFF"
             End If
-            If fwtCmd.Name.ToString.Contains("ALT4") = True Then
-                fwtCmd.ToolTipText = "ALT 4 OFF"
+            If button.Name.ToString.Contains("ALT4") = True Then
+                button.ToolTipText = "ALT 4 OFF"
             End If
             BackValveCount -= 1
         End If
@@ -334,20 +334,20 @@ Partial Public Class Form1
         ' Pressure is sent only while at least one accessory valve is on and cleaning is off.
         ' Otherwise 0 PSI goes out and pressUpdateEnable is cleared.
         If BackValveCount <= 0 Then
-            fwtPressSet = 0
+            setPress = 0
             pressUpdateEnable = False
         Else
             If cmdClean.Tag = "on" Then
-                fwtPressSet = 0
+                setPress = 0
                 pressUpdateEnable = False
             Else
-                fwtPressSet = convertPress(Val(TxtPressSet.Text), pressUnits, "PSI")
+                setPress = convertPress(Val(TxtPressSet.Text), pressUnits, "PSI")
                 pressUpdateEnable = True
             End If
         End If
 
         ' Pressure is passed in PSI, whatever unit is on display.
-        manualUpdate(Val(SupplyValveComboBox.Text), Val(HoldValveComboBox.Text), Val(StepComboBox.Text), fwtPressSet)
+        manualUpdate(Val(SupplyValveComboBox.Text), Val(HoldValveComboBox.Text), Val(StepComboBox.Text), setPress)
 
     End Sub
 

@@ -341,40 +341,40 @@ Partial Public Class Form1
     End Sub
 
     Private Sub mnuProject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProject.Click
-        Dim f2 As ValveSequenceForm
+        Dim f As ValveSequenceForm
         Dim valveByte(32) As Integer
         Dim valveNumber As Integer = 0
-        f2 = Me.ActiveMdiChild
-        If f2 Is Nothing Then Exit Sub
+        f = Me.ActiveMdiChild
+        If f Is Nothing Then Exit Sub
         ' Index 0 is never set, and valves 1 to 32 index the array directly. A valve number
         ' outside 0 to 32 throws here.
         Array.Clear(valveByte, 1, 32)
         ' Valves already in the valve space are not added again.
-        For k As Integer = 1 To f2.valves(0).Number
-            valveByte(f2.valves(k).Number) = 1
+        For k As Integer = 1 To f.valves(0).Number
+            valveByte(f.valves(k).Number) = 1
         Next
-        For j As Integer = 0 To f2.StepGrid.RowCount - 2
+        For j As Integer = 0 To f.StepGrid.RowCount - 2
             ' A step with no valve, such as FLUSH ("N/A"), reads as 0 and is passed over.
-            valveNumber = Val(f2.StepGrid.Rows(j).Cells("colValve").Value)
+            valveNumber = Val(f.StepGrid.Rows(j).Cells("colValve").Value)
             ' Each valve is added once, in order of first appearance.
             If valveNumber > 0 AndAlso valveByte(valveNumber) = 0 Then
                 valveByte(valveNumber) = 1
-                f2.addValve(f2.StepGrid.Rows(j).Cells("colValve").Value)
+                f.addValve(f.StepGrid.Rows(j).Cells("colValve").Value)
             End If
         Next
-        f2.drawPS()
+        f.drawPS()
 
     End Sub
 
     Private Sub mnuNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNew.Click
-        Dim f5 As New ValveSequenceForm
-        f5.MdiParent = Me
-        f5.Text = "Octaflow - Untitled"
-        f5.tubingSize = My.Settings.setTubingSize
+        Dim newForm As New ValveSequenceForm
+        newForm.MdiParent = Me
+        newForm.Text = "Octaflow - Untitled"
+        newForm.tubingSize = My.Settings.setTubingSize
         ' The new window takes the current pressure and time units.
-        f5.unitsPress = pressUnits
-        f5.unitsTime = timeUnits
-        f5.Show()
+        newForm.unitsPress = pressUnits
+        newForm.unitsTime = timeUnits
+        newForm.Show()
         oldStep = 0
     End Sub
 

@@ -10,7 +10,7 @@ Partial Public Class Form1
     ''' Fields declared with Dim are private to Form1 but visible in all of its partial files. Each
     ''' starts at its type's default value (0, False or Nothing) until assigned.
     ''' </summary>
-    Dim val1 As Integer
+    Dim pressedValve As Integer
 
     Dim SEC As Integer
     Dim MIN As Integer

@@ -162,8 +162,8 @@ Module USB
     ''' </summary>
     Private Sub readInput()
         Static startPos As Integer
-        Static testDataCount As Boolean = True
-        Static tmpFlash As Boolean = True
+        Static echoesMatched As Boolean = True
+        Static blockVerified As Boolean = True
         Static StepInc As Integer = 0
         Dim retVal As Boolean
         Dim k As Integer
@@ -225,7 +225,7 @@ Module USB
                                 If (downloadStepCount < StepCount) Then
                                     For k = 1 To 14
                                         If (DownLoadData(StepCount - downloadStepCount, k) <> bufferIN(k)) Then
-                                            testDataCount = False
+                                            echoesMatched = False
                                         End If
                                     Next k
 
@@ -250,9 +250,9 @@ Module USB
                                 downloadStepCount -= 1
                                 If (downloadStepCount = -1) Then
                                     ' The sequence is enabled only if every echo matched;
-                                    ' testDataCount is reset for the next download.
-                                    sequenceEN = testDataCount
-                                    testDataCount = True
+                                    ' echoesMatched is reset for the next download.
+                                    sequenceEN = echoesMatched
+                                    echoesMatched = True
                                 End If
 
                                 retVal = myDev.BulkOutEndPt.XferData(bufferOUT, 17)
@@ -282,16 +282,16 @@ Module USB
                             startPos += 16
 
                             If (startPos = &H40) Then
-                                tmpFlash = True
+                                blockVerified = True
                                 For k = 0 To 63  'after 64 bytes are received in buffer, the file starting at the block position is loaded from splash screen and compared.
                                     If (dataIN(k) <> FlashBuffer(64 * block + k)) Then
-                                        tmpFlash = False
+                                        blockVerified = False
                                         Exit For   'If compared data read from the flash is not the same age, then the progress bar freezes (system will be reset by the end of the download)
                                     End If
                                 Next
                                 ' block advances only when the comparison passes; otherwise the
                                 ' next data request sends the same block again.
-                                If (tmpFlash) Then
+                                If (blockVerified) Then
                                     block += 1
 
                                 End If

@@ -21,7 +21,7 @@ Partial Class ValveSequenceForm
     Friend WithEvents mnuDeleteValve As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents DeleteValveSeparator As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuProperties As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ValueScrollBar As System.Windows.Forms.HScrollBar
+    Friend WithEvents ValveScrollBar As System.Windows.Forms.HScrollBar
     Friend WithEvents mnuDeleteRow As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuStartStep As System.Windows.Forms.ToolStripMenuItem

@@ -6,14 +6,14 @@ Partial Public Class ValveSequenceForm
         Dim f As Integer = 0
 
         'find out which buttons is clicked...f is index valves
-        Dim tmph As Integer = TextRenderer.MeasureText("H", _valveNumberFont).Height / 2
+        Dim halfHeight As Integer = TextRenderer.MeasureText("H", _valveNumberFont).Height / 2
         Dim valveX As Integer
         Dim valveY As Integer
         f = 0
 
         ' Start x of the first valve, shifted left by the scroll percentage of the panel width;
         ' e.g. offset 20, width 400, scroll 25 gives 20 - 100 = -80.
-        vnPOS = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100
+        vnPOS = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValveScrollBar.Value / 100
         ' Entry 0 holds the valve count, so valves are indexed from 1 and f = 0 means no hit.
         For i = 1 To valves(0).Number
             valveY = vnTOP + 30 + TextRenderer.MeasureText("H", _valveNumberFont).Height / 2
@@ -37,9 +37,9 @@ Partial Public Class ValveSequenceForm
                     vnPOS += StatusLabel.Width
             End Select
             vnPOS += vnSPACE
-            ' The hit box is tmph either side of the valve centre across and 3 * tmph up and down,
-            ' so the label below the valve also counts.
-            If Math.Abs(e.X - valveX) < tmph And Math.Abs(e.Y - valveY) < 3 * tmph Then
+            ' The hit box is halfHeight either side of the valve centre across and 3 * halfHeight up
+            ' and down, so the label below the valve also counts.
+            If Math.Abs(e.X - valveX) < halfHeight And Math.Abs(e.Y - valveY) < 3 * halfHeight Then
                 f = i
 
                 ' Stores the 1-based valve index for the properties box.

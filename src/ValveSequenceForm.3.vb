@@ -284,7 +284,7 @@ Partial Public Class ValveSequenceForm
     Private Sub ValveContextMenu_Opening(sender As Object, e As CancelEventArgs) Handles ValveContextMenu.Opening
         Dim tmpVNoffset2 As Integer
 
-        tmpVNoffset2 = DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100
+        tmpVNoffset2 = DetailSplitter.Panel1.ClientSize.Width * ValveScrollBar.Value / 100
 
         If My.Settings.setDisplayMode = True Then
             mnuDeleteValve.Visible = False

@@ -48,16 +48,16 @@ Partial Public Class ValveSequenceForm
             For k As Integer = 0 To n - 1
                 tmp(k) = StepGrid.SelectedCells(k).RowIndex ''row in grid
             Next
-            Dim raa() As Integer
+            Dim rows() As Integer
             ' A row with several selected cells appears once per cell, so duplicates are dropped
             ' to keep a row from being removed twice.
-            raa = tmp.Distinct().ToArray
-            Array.Sort(raa)
+            rows = tmp.Distinct().ToArray
+            Array.Sort(rows)
             ' Rows are removed from the highest index down so each removal leaves the lower
             ' indexes still to be removed unchanged. With rows 2 and 5 selected, 5 goes first;
             ' removing 2 first would move the old row 5 to index 4.
-            For i As Integer = raa.Count - 1 To 0 Step -1
-                StepGrid.Rows.RemoveAt(raa(i))
+            For i As Integer = rows.Count - 1 To 0 Step -1
+                StepGrid.Rows.RemoveAt(rows(i))
             Next
             drawGrid()
         Catch ex As Exception
@@ -71,21 +71,21 @@ Partial Public Class ValveSequenceForm
     ''' </summary>
     Private Sub ClearRowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearRowToolStripMenuItem.Click
         Try
-            Dim dgl As New DataGridViewRow
-            dgl = StepGrid.Rows(dgvActiveRow)
-            dgl.Cells("colSYNC").Value = "OFF"
-            dgl.Cells("colSolution").Value = ""
-            dgl.Cells("colValve").Value = ""
-            dgl.Cells("colSYNC").Value = "OFF"
-            dgl.Cells("colSYNC").Tag = ""
-            dgl.Tag = ""
-            dgl.Cells("colFLUSH").Value = "OFF"
-            dgl.Cells("colALT").Tag = "0"
-            dgl.Cells("colTime").Value = ""
-            dgl.Cells("colPressure").Value = "0"
-            dgl.Cells("colFlow").Value = ""
-            dgl.Cells("colSpikeVolt").Value = My.Settings.setSpikeVolt
-            dgl.Cells("colSpikeTime").Value = My.Settings.setSpikeTime
+            Dim row As New DataGridViewRow
+            row = StepGrid.Rows(dgvActiveRow)
+            row.Cells("colSYNC").Value = "OFF"
+            row.Cells("colSolution").Value = ""
+            row.Cells("colValve").Value = ""
+            row.Cells("colSYNC").Value = "OFF"
+            row.Cells("colSYNC").Tag = ""
+            row.Tag = ""
+            row.Cells("colFLUSH").Value = "OFF"
+            row.Cells("colALT").Tag = "0"
+            row.Cells("colTime").Value = ""
+            row.Cells("colPressure").Value = "0"
+            row.Cells("colFlow").Value = ""
+            row.Cells("colSpikeVolt").Value = My.Settings.setSpikeVolt
+            row.Cells("colSpikeTime").Value = My.Settings.setSpikeTime
 
             drawGrid()
         Catch ex As Exception
@@ -140,7 +140,7 @@ Partial Public Class ValveSequenceForm
 
     End Sub
 #Region "colPressVisual"
-    Private Sub ValueScrollBar_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValueScrollBar.ValueChanged
+    Private Sub ValveScrollBar_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ValveScrollBar.ValueChanged
         drawPS()
     End Sub
 

@@ -26,7 +26,7 @@ Partial Public Class ValveSequenceForm
         Dim valveY As Integer = vnTOP + 30 + numberHeight / 2
         Dim valveX As Integer
         Dim centre As New StringFormat With {.Alignment = StringAlignment.Center, .LineAlignment = StringAlignment.Center}
-        vnPOS = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100
+        vnPOS = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValveScrollBar.Value / 100
         For i = 1 To count
             Select Case valves(i).Syringe
                 Case 5, 10, 20, 30, 60
@@ -50,7 +50,7 @@ Partial Public Class ValveSequenceForm
     ''' solution that addValve gives the valve once Enter is pressed (ValveNumberBox_KeyDown).
     ''' </summary>
     Sub drawValve(solution As String)
-        Dim next0 As Integer = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValueScrollBar.Value / 100 + valves(0).Number * (StatusLabel.Width + vnSPACE)
+        Dim next0 As Integer = _valveNumberOffset - DetailSplitter.Panel1.ClientSize.Width * ValveScrollBar.Value / 100 + valves(0).Number * (StatusLabel.Width + vnSPACE)
         ValveNumberBox.Tag = solution
         ValveNumberBox.Left = next0 + (StatusLabel.Width - ValveNumberBox.Width) / 2
         ValveNumberBox.Top = vnTOP + 30

@@ -45,7 +45,7 @@ Partial Class ValveSequenceForm
         Me.lblALTimage = New System.Windows.Forms.Label()
         Me.SolutionLabel = New System.Windows.Forms.Label()
         Me.ValveNumberBox = New System.Windows.Forms.TextBox()
-        Me.ValueScrollBar = New System.Windows.Forms.HScrollBar()
+        Me.ValveScrollBar = New System.Windows.Forms.HScrollBar()
         Me.ValvePropertiesBox = New System.Windows.Forms.GroupBox()
         Me.cmdCancel = New System.Windows.Forms.Button()
         Me.cmdSave = New System.Windows.Forms.Button()
@@ -95,7 +95,7 @@ Partial Class ValveSequenceForm
         Me.mnuKPA = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMBAR = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuPSI = New System.Windows.Forms.ToolStripMenuItem()
-        Me.TermperatureToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TimeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMS = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSEC = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuMIN = New System.Windows.Forms.ToolStripMenuItem()
@@ -147,7 +147,7 @@ Partial Class ValveSequenceForm
         Me.MainSplitter.Panel1.Controls.Add(Me.lblALTimage)
         Me.MainSplitter.Panel1.Controls.Add(Me.SolutionLabel)
         Me.MainSplitter.Panel1.Controls.Add(Me.ValveNumberBox)
-        Me.MainSplitter.Panel1.Controls.Add(Me.ValueScrollBar)
+        Me.MainSplitter.Panel1.Controls.Add(Me.ValveScrollBar)
         Me.MainSplitter.Panel1.Controls.Add(Me.ValvePropertiesBox)
         '
         'MainSplitter.Panel2
@@ -528,14 +528,14 @@ Partial Class ValveSequenceForm
         Me.ValveNumberBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         Me.ValveNumberBox.Visible = False
         '
-        'ValueScrollBar
+        'ValveScrollBar
         '
-        Me.ValueScrollBar.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.ValueScrollBar.Location = New System.Drawing.Point(0, 292)
-        Me.ValueScrollBar.Maximum = 180
-        Me.ValueScrollBar.Name = "ValueScrollBar"
-        Me.ValueScrollBar.Size = New System.Drawing.Size(1262, 16)
-        Me.ValueScrollBar.TabIndex = 56
+        Me.ValveScrollBar.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.ValveScrollBar.Location = New System.Drawing.Point(0, 292)
+        Me.ValveScrollBar.Maximum = 180
+        Me.ValveScrollBar.Name = "ValveScrollBar"
+        Me.ValveScrollBar.Size = New System.Drawing.Size(1262, 16)
+        Me.ValveScrollBar.TabIndex = 56
         '
         'ValvePropertiesBox
         '
@@ -943,7 +943,7 @@ Partial Class ValveSequenceForm
         '
         'UnitsToolStripMenuItem
         '
-        Me.UnitsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PressureToolStripMenuItem, Me.TermperatureToolStripMenuItem})
+        Me.UnitsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PressureToolStripMenuItem, Me.TimeToolStripMenuItem})
         Me.UnitsToolStripMenuItem.Name = "UnitsToolStripMenuItem"
         Me.UnitsToolStripMenuItem.Size = New System.Drawing.Size(237, 22)
         Me.UnitsToolStripMenuItem.Text = "Units"
@@ -979,12 +979,12 @@ Partial Class ValveSequenceForm
         Me.mnuPSI.Size = New System.Drawing.Size(112, 22)
         Me.mnuPSI.Text = "PSI"
         '
-        'TermperatureToolStripMenuItem
+        'TimeToolStripMenuItem
         '
-        Me.TermperatureToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMS, Me.mnuSEC, Me.mnuMIN})
-        Me.TermperatureToolStripMenuItem.Name = "TermperatureToolStripMenuItem"
-        Me.TermperatureToolStripMenuItem.Size = New System.Drawing.Size(118, 22)
-        Me.TermperatureToolStripMenuItem.Text = "Time"
+        Me.TimeToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuMS, Me.mnuSEC, Me.mnuMIN})
+        Me.TimeToolStripMenuItem.Name = "TimeToolStripMenuItem"
+        Me.TimeToolStripMenuItem.Size = New System.Drawing.Size(118, 22)
+        Me.TimeToolStripMenuItem.Text = "Time"
         '
         'mnuMS
         '

@@ -51,7 +51,7 @@ Partial Public Class ValveSequenceForm
     Private WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
     Private WithEvents UnitsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Private WithEvents PressureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Private WithEvents TermperatureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents TimeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Private WithEvents pnlR As System.Windows.Forms.Panel
     Private WithEvents lblPauseKeyInput As System.Windows.Forms.Label
     Private WithEvents lblPauseInput As System.Windows.Forms.Label

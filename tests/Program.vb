@@ -159,7 +159,7 @@ Friend Module Program
     Friend Function ValvePoint(f As ValveSequenceForm, slot As Integer) As Drawing.Point
         Dim numberHeight As Integer = TextRenderer.MeasureText("H", New Drawing.Font("Arial Black", 20)).Height
         Dim width As Integer = CType(Field(f, "StatusLabel"), Label).Width
-        Dim x As Integer = 100 - f.DetailSplitter.Panel1.ClientSize.Width * f.ValueScrollBar.Value / 100 + (slot - 1) * (width + 40) + width / 2
+        Dim x As Integer = 100 - f.DetailSplitter.Panel1.ClientSize.Width * f.ValveScrollBar.Value / 100 + (slot - 1) * (width + 40) + width / 2
         Return New Drawing.Point(x, 20 + 30 + numberHeight / 2)
     End Function
 

@@ -73,11 +73,11 @@ Public Class SequenceWindowTests
             Assert.Equal(Reservoir, OnUi(Function() Pixel(f, second.X - 20, 170)))
 
             ' The scroll bar moves the space.
-            OnUi(Sub() f.ValueScrollBar.Value = 5)
+            OnUi(Sub() f.ValveScrollBar.Value = 5)
             Dim moved = OnUi(Function() ValvePoint(f, 1))
             Assert.True(moved.X < p.X)
             Assert.Equal(Reservoir, OnUi(Function() Pixel(f, moved.X + 20, 170)))
-            OnUi(Sub() f.ValueScrollBar.Value = 0)
+            OnUi(Sub() f.ValveScrollBar.Value = 0)
 
             ' A resize draws on a new bitmap and lets the old one go.
             Dim before = OnUi(Function() f.MainSplitter.Panel1.BackgroundImage)
@@ -94,7 +94,7 @@ Public Class SequenceWindowTests
             Dim all = NewSequence()
             Assert.Equal(Enumerable.Range(1, 32), OnUi(Function() Enumerable.Range(1, all.valves(0).Number).Select(Function(i) all.valves(i).Number).ToList()))
             ' Scrolled fully right, valve 32 is drawn inside the space; given a solution, a click adds its step.
-            OnUi(Sub() all.ValueScrollBar.Value = all.ValueScrollBar.Maximum - all.ValueScrollBar.LargeChange + 1)
+            OnUi(Sub() all.ValveScrollBar.Value = all.ValveScrollBar.Maximum - all.ValveScrollBar.LargeChange + 1)
             Dim last = OnUi(Function() ValvePoint(all, 32))
             Assert.InRange(last.X, 0, OnUi(Function() all.MainSplitter.Panel1.ClientSize.Width - 30))
             Assert.Equal(Reservoir, OnUi(Function() Pixel(all, last.X + 20, 170)))
