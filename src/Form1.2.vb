@@ -376,7 +376,7 @@ Partial Public Class Form1
 
         'update pressure set point to pressure controller
         Dim psi As Single
-        psi = convertPress(press, "PSI", "PSI")
+        psi = press
         Dim pressureCode As Integer
         ' The calibration is a cubic below 3 PSI and linear above, each after an offset. For
         ' example, 1 PSI gives 46, 0 gives 12, and 5 gives 173.

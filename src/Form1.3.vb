@@ -14,7 +14,7 @@ Partial Public Class Form1
         Try
 
             Dim fs As System.IO.TextWriter = System.IO.File.CreateText(Application.UserAppDataPath + "\SL.xml")
-            Dim tn As New TreeNode
+            Dim tn As TreeNode
             Dim curItem As Integer = 0
             ' GetNodeCount(True) counts nodes at every depth, which matches the one line written
             ' per node.
@@ -68,12 +68,6 @@ Partial Public Class Form1
 
         Dim setPress As Single
         Dim ts As ToolStripButton
-
-        Dim stPress As String
-
-        stPress = Trim(lbl6.Text)
-
-        Static SequenceCounter As Integer = 0
 
         Try
             If e.KeyCode = Keys.Escape Then
@@ -383,11 +377,7 @@ Partial Public Class Form1
         Dim setPress As Single
         Dim ts As ToolStripButton
 
-        Dim stPress As String
-
         ts = CType(sender, ToolStripButton)
-
-        stPress = Trim(lbl6.Text)
 
         If cmdLatch.ToolTipText = "Valves LATCHED" Then
 
@@ -492,10 +482,6 @@ Partial Public Class Form1
         Dim ts As ToolStripButton
 
         ts = CType(sender, ToolStripButton)
-
-        Dim stPress As String
-
-        stPress = Trim(lbl6.Text)
 
         If cmdCleanRun.Visible Then
         Else
@@ -630,14 +616,12 @@ Partial Public Class Form1
     Private Sub initializeSolutionLibrary()
 
         Dim fs As TextReader
-        Dim tn As New TreeNode
+        Dim tn As TreeNode
         Dim InLine As String
-        Dim a, b, c, level, i As Integer
-        Dim fName As String
+        Dim a, b, level, i As Integer
         Dim nodeText, nodeTag As String
 
         level = 0
-        fName = Application.UserAppDataPath.ToString
         Try
             ' Any failure to open, not only a missing file, overwrites the file with three
             ' top-level groups, which is then opened below.

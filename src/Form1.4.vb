@@ -118,14 +118,11 @@ Partial Public Class Form1
         ' count with 8 lines per valve, then the notes to the end of the file.
         objReader = IO.File.OpenText(fn)
 
-        Dim objCell As New DataGridViewButtonCell()
-
         Dim f As New ValveSequenceForm
 
 
         Try
 
-            objCell.FlatStyle = FlatStyle.Flat
             f.MdiParent = Me
             f.Show()
             Dim s = objReader.ReadLine
@@ -529,8 +526,6 @@ Partial Public Class Form1
         Dim objReader As IO.TextReader
         objReader = IO.File.OpenText(fn)
 
-        Dim objCell As New DataGridViewButtonCell()
-        objCell.FlatStyle = FlatStyle.Flat
 
 
         Dim f As New ValveSequenceForm

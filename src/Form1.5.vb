@@ -13,7 +13,7 @@ Partial Public Class Form1
         ActiveSequenceForm.seqData.EndStep = 0
 
         Dim code As Integer
-        Dim dr1 As New DataGridViewRow
+        Dim dr1 As DataGridViewRow
         Dim psi As Single
         Dim stepTime As Long
 
@@ -281,10 +281,8 @@ Partial Public Class Form1
     Private Sub tmrSequence_Tick(sender As Object, e As EventArgs) Handles tmrSequence.Tick
         ' These statics persist across ticks. rowColor holds the running row's own color so it
         ' can be restored when the step changes.
-        Static UnitsChanged As Boolean = False
         Static rowColor As Color = Color.White
         Static timerText As String = ""
-        Static _staticToggle As Boolean = False
         Label3.Text = timeUnits
         lblRun.Enabled = sequenceEN And Not StopTag
         lblStop.Enabled = sequenceEN
@@ -303,7 +301,6 @@ Partial Public Class Form1
                     frmPMActive.StepGrid.Rows(currentStep - 1).DefaultCellStyle.BackColor = Color.LightBlue
                     oldStep = currentStep
                     RemainingTime = TimeSpan.FromMilliseconds(convertTime(frmPMActive.StepGrid.Rows(currentStep - 1).Cells("colTime").Value, frmPMActive.unitsTime))
-                    UnitsChanged = False
                     frmPMActive.StepGrid.FirstDisplayedScrollingRowIndex = currentStep - 1
                 End If
                 ' Mono's grid does not repaint a row whose style changed.

@@ -3,11 +3,10 @@ Partial Public Class Form1
 
     Private Sub KnobPanel_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles KnobPanel.MouseMove
         Static PreviousKnobAngle As Single = 0.0
-        Static PressValue As Single
-        Static KnobDotX, KnobDotY As Integer
+        Dim PressValue As Single
+        Dim KnobDotX, KnobDotY As Integer
 
-        ' Reloaded on every event, so values typed or set by the arrows are picked up. The Static
-        ' keeps nothing between moves.
+        ' Reloaded on every event, so values typed or set by the arrows are picked up.
         PressValue = convertPress(Val(TxtPressSet.Text), pressUnits, "PSI")
         pressChangedByKnobArrow = True
 
@@ -56,7 +55,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub TxtPressSetUpDown_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtPressSetUpDown.ValueChanged
-        Static PressSetValue As Single
+        Dim PressSetValue As Single
         Try
             pressChangedByKnobArrow = True
 
@@ -281,7 +280,7 @@ Partial Public Class Form1
 
     Private Sub cmdAccessory_Valve_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdFlush.MouseUp, cmdALT1.MouseUp, cmdALT2.MouseUp, cmdALT3.MouseUp, cmdALT4.MouseUp
         Dim imageName As String
-        Dim button As New ToolStripButton()
+        Dim button As ToolStripButton
         Dim setPress As Single
 
         button = sender

@@ -3,11 +3,6 @@ Imports System.Reflection
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Variables & Constants"
-
-    Private KnobColor As Color
-#End Region
-
     ''' <summary>
     ''' Cycles the pressure unit PSI → mmHg → mbar → kPa → PSI on each click, converting the active
     ''' sequence window, the live reading and the set point from the unit being left.

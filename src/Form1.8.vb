@@ -8,11 +8,7 @@ Partial Public Class Form1
     'Required by the Windows Form Designer
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
-        Static _staticMode As Byte = 0
-        Static _labelColor As Color = Color.White
-        Static _staticLabel As String = ""
-        Static _staticEnabled As Boolean = False
-        Static _pressureValue As Single = 0
+        Dim pressure As Single
 
         ' Run stays disabled while StopTag is set, even when sequenceEN is true.
         lblRun.Enabled = sequenceEN And Not StopTag
@@ -20,26 +16,26 @@ Partial Public Class Form1
         lblReturn.Enabled = sequenceEN
 
         ' setPOffset is written by nudCalSensor, so a calibration change shows on the next tick.
-        _pressureValue = iPressure + My.Settings.setPOffset - pressOffset
+        pressure = iPressure + My.Settings.setPOffset - pressOffset
         ' Readings below PressMinimum show 0 and go through neither curve.
-        If _pressureValue < PressMinimum Then
-            _pressureValue = 0
+        If pressure < PressMinimum Then
+            pressure = 0
         ElseIf iPressure < 100 Then
             ' The curve is chosen by the raw iPressure but evaluated on the offset-corrected
             ' value. For example, 50 gives about 1.311 - 0.15 = 1.16 PSI.
-            _pressureValue = -0.00000401146 * Math.Pow(_pressureValue, 3) + 0.000698502 * Math.Pow(_pressureValue, 2) - 0.000919279 * _pressureValue + 0.112512
-            _pressureValue = _pressureValue - 0.15
+            pressure = -0.00000401146 * Math.Pow(pressure, 3) + 0.000698502 * Math.Pow(pressure, 2) - 0.000919279 * pressure + 0.112512
+            pressure = pressure - 0.15
         Else
             ' For example, 200 gives 0.0285283 * 200 + 0.178056 - 0.12 = 5.76 PSI.
-            _pressureValue = 0.0285283 * _pressureValue + 0.178056
-            _pressureValue = _pressureValue - 0.12
+            pressure = 0.0285283 * pressure + 0.178056
+            pressure = pressure - 0.12
         End If
-        If _pressureValue < 0 Then _pressureValue = 0
+        If pressure < 0 Then pressure = 0
         ' Both fits give PSI, so conversion always starts from "PSI".
-        lblPress.Text = Format(convertPress(_pressureValue, "PSI", pressUnits), "#0.00")
+        lblPress.Text = Format(convertPress(pressure, "PSI", pressUnits), "#0.00")
     End Sub
     Private Sub checkErrors()
-        Dim dgvr As New DataGridViewRow
+        Dim dgvr As DataGridViewRow
         Dim unitsTime As String
         Dim unitsPress As String
         ActiveSequenceForm = CType(Me.ActiveMdiChild, ValveSequenceForm)

@@ -164,7 +164,6 @@ Module USB
         Static startPos As Integer
         Static echoesMatched As Boolean = True
         Static blockVerified As Boolean = True
-        Static StepInc As Integer = 0
         Dim retVal As Boolean
         Dim k As Integer
 
@@ -361,7 +360,7 @@ Module USB
         ' Flush time is sent low byte first; 1000 gives 232 and 3.
         tmp = My.Settings.setFlushTime Mod 256
         bufferOUT(7) = tmp
-        bufferOUT(8) = CInt(Int(My.Settings.setFlushTime / 256))
+        bufferOUT(8) = Int(My.Settings.setFlushTime / 256)
         holdVolt = calculateVolt(My.Settings.setHoldVolt)
 
         'Sequence holding voltage default to 0 (PRESSURE_DOWN) (Flushing / Trap Hold)

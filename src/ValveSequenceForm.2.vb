@@ -9,7 +9,6 @@ Partial Public Class ValveSequenceForm
         Dim halfHeight As Integer = TextRenderer.MeasureText("H", _valveNumberFont).Height / 2
         Dim valveX As Integer
         Dim valveY As Integer
-        f = 0
 
         ' Start x of the first valve, shifted left by the scroll percentage of the panel width;
         ' e.g. offset 20, width 400, scroll 25 gives 20 - 100 = -80.

@@ -92,7 +92,6 @@ Partial Public Class ValveSequenceForm
     ''' is 32 when display mode adds every valve.
     ''' </summary>
     Sub addValve(vn0 As String)
-        Dim tmpValve As New Valve
         With valves(0)
             .Number += 1
         End With
@@ -282,10 +281,6 @@ Partial Public Class ValveSequenceForm
 
 
     Private Sub ValveContextMenu_Opening(sender As Object, e As CancelEventArgs) Handles ValveContextMenu.Opening
-        Dim tmpVNoffset2 As Integer
-
-        tmpVNoffset2 = DetailSplitter.Panel1.ClientSize.Width * ValveScrollBar.Value / 100
-
         If My.Settings.setDisplayMode = True Then
             mnuDeleteValve.Visible = False
             DeleteValveSeparator.Visible = False

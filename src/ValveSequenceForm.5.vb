@@ -21,12 +21,12 @@ Partial Public Class ValveSequenceForm
                 End Select
             ElseIf e.ColumnIndex = StepGrid.Columns("colPressure").Index Then
                 ' Pressure tags are kept in PSI whatever unit is shown.
-                StepGrid.Rows(e.RowIndex).Cells("colPressure").Tag = convertPress(CSng(Val(StepGrid.Rows(e.RowIndex).Cells("colPressure").Value)), unitsPress, "PSI")
+                StepGrid.Rows(e.RowIndex).Cells("colPressure").Tag = convertPress(Val(StepGrid.Rows(e.RowIndex).Cells("colPressure").Value), unitsPress, "PSI")
             ElseIf e.ColumnIndex = StepGrid.Columns("colFlow").Index Then
 
                 ' After a flow edit, the pressure cell is shown again from its PSI tag in the
                 ' current units.
-                StepGrid.Rows(e.RowIndex).Cells("colPressure").Value = convertPress(CSng(Val(StepGrid.Rows(e.RowIndex).Cells("colPressure").Tag)), "PSI", unitsPress)
+                StepGrid.Rows(e.RowIndex).Cells("colPressure").Value = convertPress(Val(StepGrid.Rows(e.RowIndex).Cells("colPressure").Tag), "PSI", unitsPress)
             End If
         Catch
         Finally
@@ -363,9 +363,9 @@ Partial Public Class ValveSequenceForm
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' Val turns non-numeric text into 0.
-        seqData.LPStart = CSng(Val(txtLStart.Text))
-        seqData.LPEnd = CSng(Val(txtLEnd.Text))
-        seqData.LPCount = CInt(Val(txtLC.Text))
+        seqData.LPStart = Val(txtLStart.Text)
+        seqData.LPEnd = Val(txtLEnd.Text)
+        seqData.LPCount = Val(txtLC.Text)
         LoopBox.Visible = False
         drawPS()
         drawGrid()

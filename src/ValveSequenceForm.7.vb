@@ -71,7 +71,7 @@ Partial Public Class ValveSequenceForm
     ''' </summary>
     Private Sub ClearRowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearRowToolStripMenuItem.Click
         Try
-            Dim row As New DataGridViewRow
+            Dim row As DataGridViewRow
             row = StepGrid.Rows(dgvActiveRow)
             row.Cells("colSYNC").Value = "OFF"
             row.Cells("colSolution").Value = ""
