@@ -39,72 +39,72 @@ Partial Public Class Form1
             ' value leaves bytes 1-4 at zero.
             Dim valveNumber As Double = Val(dr1.Cells("colValve").Value)
             If valveNumber = 1 Then
-                DownLoadData(counter, 1) = &H2S
+                DownLoadData(counter, 1) = &H2
             ElseIf valveNumber = 2 Then
-                DownLoadData(counter, 1) = &H8S
+                DownLoadData(counter, 1) = &H8
             ElseIf valveNumber = 3 Then
-                DownLoadData(counter, 1) = &H1S
+                DownLoadData(counter, 1) = &H1
             ElseIf valveNumber = 4 Then
-                DownLoadData(counter, 1) = &H4S
+                DownLoadData(counter, 1) = &H4
             ElseIf valveNumber = 5 Then
-                DownLoadData(counter, 1) = &H10S
+                DownLoadData(counter, 1) = &H10
             ElseIf valveNumber = 6 Then
-                DownLoadData(counter, 1) = &H80S
+                DownLoadData(counter, 1) = &H80
             ElseIf valveNumber = 7 Then
-                DownLoadData(counter, 1) = &H20S
+                DownLoadData(counter, 1) = &H20
             ElseIf valveNumber = 8 Then
-                DownLoadData(counter, 1) = &H40S
+                DownLoadData(counter, 1) = &H40
 
             ElseIf valveNumber = 9 Then
-                DownLoadData(counter, 2) = &H2S
+                DownLoadData(counter, 2) = &H2
             ElseIf valveNumber = 10 Then
-                DownLoadData(counter, 2) = &H8S
+                DownLoadData(counter, 2) = &H8
             ElseIf valveNumber = 11 Then
-                DownLoadData(counter, 2) = &H1S
+                DownLoadData(counter, 2) = &H1
             ElseIf valveNumber = 12 Then
-                DownLoadData(counter, 2) = &H4S
+                DownLoadData(counter, 2) = &H4
             ElseIf valveNumber = 13 Then
-                DownLoadData(counter, 2) = &H20S
+                DownLoadData(counter, 2) = &H20
             ElseIf valveNumber = 14 Then
-                DownLoadData(counter, 2) = &H80S
+                DownLoadData(counter, 2) = &H80
             ElseIf valveNumber = 15 Then
-                DownLoadData(counter, 2) = &H40S
+                DownLoadData(counter, 2) = &H40
             ElseIf valveNumber = 16 Then
-                DownLoadData(counter, 2) = &H10S
+                DownLoadData(counter, 2) = &H10
 
             ElseIf valveNumber = 17 Then
-                DownLoadData(counter, 3) = &H80S
+                DownLoadData(counter, 3) = &H80
             ElseIf valveNumber = 18 Then
-                DownLoadData(counter, 3) = &H2S
+                DownLoadData(counter, 3) = &H2
             ElseIf valveNumber = 19 Then
-                DownLoadData(counter, 3) = &H8S
+                DownLoadData(counter, 3) = &H8
             ElseIf valveNumber = 20 Then
-                DownLoadData(counter, 3) = &H1S
+                DownLoadData(counter, 3) = &H1
             ElseIf valveNumber = 21 Then
-                DownLoadData(counter, 3) = &H4S
+                DownLoadData(counter, 3) = &H4
             ElseIf valveNumber = 22 Then
-                DownLoadData(counter, 3) = &H20S
+                DownLoadData(counter, 3) = &H20
             ElseIf valveNumber = 23 Then
-                DownLoadData(counter, 3) = &H40S
+                DownLoadData(counter, 3) = &H40
             ElseIf valveNumber = 24 Then
-                DownLoadData(counter, 3) = &H10S
+                DownLoadData(counter, 3) = &H10
 
             ElseIf valveNumber = 25 Then
-                DownLoadData(counter, 4) = &H40S
+                DownLoadData(counter, 4) = &H40
             ElseIf valveNumber = 26 Then
-                DownLoadData(counter, 4) = &H2S
+                DownLoadData(counter, 4) = &H2
             ElseIf valveNumber = 27 Then
-                DownLoadData(counter, 4) = &H8S
+                DownLoadData(counter, 4) = &H8
             ElseIf valveNumber = 28 Then
-                DownLoadData(counter, 4) = &H1S
+                DownLoadData(counter, 4) = &H1
             ElseIf valveNumber = 29 Then
-                DownLoadData(counter, 4) = &H4S
+                DownLoadData(counter, 4) = &H4
             ElseIf valveNumber = 30 Then
-                DownLoadData(counter, 4) = &H80S
+                DownLoadData(counter, 4) = &H80
             ElseIf valveNumber = 31 Then
-                DownLoadData(counter, 4) = &H20S
+                DownLoadData(counter, 4) = &H20
             ElseIf valveNumber = 32 Then
-                DownLoadData(counter, 4) = &H10S
+                DownLoadData(counter, 4) = &H10
             End If
 
             ' "---" means no spike and encodes the fixed pair 250, 20.
@@ -268,8 +268,8 @@ Partial Public Class Form1
     Private Sub cmdStop_Click(sender As Object, e As System.EventArgs)
         ' Bit 8 of STATUS0 is the running bit the timer reads. Clearing it and sending command 8
         ' stops the sequence. The timer label resets even when sending fails.
-        STATUS0 = STATUS0 And &HF7S
-        bufferOUT(0) = &H8S
+        STATUS0 = STATUS0 And &HF7
+        bufferOUT(0) = &H8
         bufferOUT(1) = STATUS0
         Try
             sendOutput()
@@ -332,7 +332,7 @@ Partial Public Class Form1
 
             ' TRIGGER uses the same wait codes as byte 14: 1 and 3 trigger, 2 user, 4 pressure.
             ' Code 8 shows the countdown in red.
-            If TRIGGER = &H0S Then
+            If TRIGGER = &H0 Then
                 lblTimer.Font = timerFont1
                 lblTimer.ForeColor = Color.Black
                 If timerText = "overrun" Then
@@ -353,11 +353,11 @@ Partial Public Class Form1
                 lblTimer.Font = timerFont2
                 lblTimer.ForeColor = Color.FromArgb(255, 50, 50)
                 Select Case TRIGGER
-                    Case &H1S : lblTimer.Text = "Waiting for trigger..."
-                    Case &H2S : lblTimer.Text = "Waiting for user (F10)..."
-                    Case &H3S : lblTimer.Text = "Waiting for trigger..."
-                    Case &H4S : lblTimer.Text = "Waiting for pressure..."
-                    Case &H8S
+                    Case &H1 : lblTimer.Text = "Waiting for trigger..."
+                    Case &H2 : lblTimer.Text = "Waiting for user (F10)..."
+                    Case &H3 : lblTimer.Text = "Waiting for trigger..."
+                    Case &H4 : lblTimer.Text = "Waiting for pressure..."
+                    Case &H8
                         lblTimer.Font = timerFont1
                         Select Case timeUnits
                             Case "MS"
@@ -374,7 +374,7 @@ Partial Public Class Form1
 
         ' The run button follows the instrument's running bit. The Tag check avoids reloading the
         ' bitmap on every tick.
-        If (STATUS0 And &H8S) = &H8 Then
+        If (STATUS0 And &H8) = &H8 Then
             If lblRun.Tag <> "play" Then
                 lblRun.Tag = "play"
                 lblRun.Image = New System.Drawing.Bitmap(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("OctaflowII64.pause32.bmp"))
@@ -388,42 +388,42 @@ Partial Public Class Form1
             End If
         End If
 
-        If (STATUS1 And &H8S) = &H8 Then
+        If (STATUS1 And &H8) = &H8 Then
             lblSYNC.BackColor = Color.CornflowerBlue
             lblSYNC.ForeColor = Color.White
         Else
             lblSYNC.BackColor = Color.Gainsboro
             lblSYNC.ForeColor = Color.Gray
         End If
-        If (valves(0) And &H10S) = &H10 Then
+        If (valves(0) And &H10) = &H10 Then
             lblF.BackColor = Color.CornflowerBlue
             lblF.ForeColor = Color.White
         Else
             lblF.BackColor = Color.Gainsboro
             lblF.ForeColor = Color.Gray
         End If
-        If (valves(0) And &H20S) = &H20 Then
+        If (valves(0) And &H20) = &H20 Then
             lblA1.BackColor = Color.CornflowerBlue
             lblA1.ForeColor = Color.White
         Else
             lblA1.BackColor = Color.Gainsboro
             lblA1.ForeColor = Color.Gray
         End If
-        If (valves(0) And &H40S) = &H40 Then
+        If (valves(0) And &H40) = &H40 Then
             lblA2.BackColor = Color.CornflowerBlue
             lblA2.ForeColor = Color.White
         Else
             lblA2.BackColor = Color.Gainsboro
             lblA2.ForeColor = Color.Gray
         End If
-        If (valves(0) And &H1S) = &H1 Then
+        If (valves(0) And &H1) = &H1 Then
             lblA3.BackColor = Color.CornflowerBlue
             lblA3.ForeColor = Color.White
         Else
             lblA3.BackColor = Color.Gainsboro
             lblA3.ForeColor = Color.Gray
         End If
-        If (valves(0) And &H2S) = &H2 Then
+        If (valves(0) And &H2) = &H2 Then
             lblA4.BackColor = Color.CornflowerBlue
             lblA4.ForeColor = Color.White
         Else
@@ -452,12 +452,12 @@ Partial Public Class Form1
 
         ' Bit 0 of STATUS1 is cleared before the reply is sent, so the reset runs once per
         ' request. sendOutput itself ignores a failed send.
-        If (STATUS1 And 1S) = 1 Then
-            STATUS1 = STATUS1 And &HFES
+        If (STATUS1 And 1) = 1 Then
+            STATUS1 = STATUS1 And &HFE
             currentStep = frmPMActive.seqData.StartStep
             currentLoop = 1
             lblLoop.Text = "1"
-            bufferOUT(0) = &H1S
+            bufferOUT(0) = &H1
             bufferOUT(1) = STATUS0
             bufferOUT(2) = STATUS1
             sendOutput()
@@ -467,8 +467,8 @@ Partial Public Class Form1
     Private Sub mnuExit_Click(sender As Object, e As System.EventArgs) Handles mnuExit.Click
         ' This sends the same stop command as the stop button. A failure is ignored so the program
         ' can exit without the instrument.
-        STATUS0 = STATUS0 And &HF7S
-        bufferOUT(0) = &H8S
+        STATUS0 = STATUS0 And &HF7
+        bufferOUT(0) = &H8
         bufferOUT(1) = STATUS0
         Try
             sendOutput()
