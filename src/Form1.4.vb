@@ -15,10 +15,9 @@ Partial Public Class Form1
 
         ' Only nodes tagged "group" can be deleted here. Solution nodes are ignored.
         If activeNode.Tag = "group" Then
-            ' OkCancel (1) plus AbortRetryIgnore (2) add up to 3, the YesNoCancel value, so the
-            ' box shows Yes, No and Cancel. Only Yes removes the folder. Remove takes the whole
-            ' subtree, so every solution under the folder goes with it.
-            resp = MsgBox("Are you sure you want to remove this folder and all associated solutions from the library?", MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.AbortRetryIgnore, "Octaflow")
+            ' Only Yes removes the folder. Remove takes the whole subtree, so every solution under
+            ' the folder goes with it.
+            resp = MsgBox("Are you sure you want to remove this folder and all associated solutions from the library?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Octaflow")
             If resp = vbYes Then
                 activeNode.Remove()
             End If
