@@ -395,7 +395,6 @@ Partial Public Class Form1
 
             'reset QMP valves to off
             manualUpdate(Val(SupplyValveComboBox.Text), Val(HoldValveComboBox.Text), Val(StepComboBox.Text), 0)
-            ' Assigning Nothing to a Byte stores 0.
             oldStep = Nothing
         Catch
         End Try

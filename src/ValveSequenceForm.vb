@@ -8,11 +8,7 @@ Partial Public Class ValveSequenceForm
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' The Finally block makes the base class dispose the form even if disposing the component
-        ' list throws.
         Try
-            ' The components field stays Nothing when the form has no non-visual components, so it
-            ' is checked before use.
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
@@ -91,10 +87,6 @@ Partial Public Class ValveSequenceForm
     Private WithEvents cmbVP As System.Windows.Forms.ComboBox
     Private WithEvents Label5 As System.Windows.Forms.Label
 
-    ''' <summary>
-    ''' This stays Nothing until the first mouse event stores its arguments, so readers must check
-    ''' it before use.
-    ''' </summary>
     Private _lastMouseArgs As System.Windows.Forms.MouseEventArgs
     ' Sequence data
     Public unitsTime As String
@@ -104,15 +96,7 @@ Partial Public Class ValveSequenceForm
     Public solution0 As String
     Public seqData As New SequenceData
 
-    ''' <summary>
-    ''' Visual Basic array bounds are upper indexes, so this holds 33 slots (0 to 32). Every slot is
-    ''' Nothing until a Valve is assigned to it.
-    ''' </summary>
     Public valves(32) As Valve
-    ''' <summary>
-    ''' As a Byte this can only hold 0 to 255. Assigning a value outside that range throws an
-    ''' OverflowException.
-    ''' </summary>
     Public valvesALT As Byte
 
     Public DragOffset As New Point(0, 0)
@@ -136,19 +120,12 @@ Partial Public Class ValveSequenceForm
     Private _psGraphics, _psGraphicsBuffer As Graphics
     Private _whiteBrush As New SolidBrush(Color.FromArgb(255, 255, 255, 254))
     Private _valveNumberFont As New Font("Arial Black", 20)
-    ''' <summary>
-    ''' As a Byte this can only hold 0 to 255. Assigning a value outside that range throws an
-    ''' OverflowException.
-    ''' </summary>
     Private altValves As Byte = 0
     Private valve0 As New Valve
     Private valve1 As New Valve
     Private valve2 As New Valve
 
     Private rowInsert As String = "none"
-    ''' <summary>
-    ''' A Dim at class level declares a Private field, the same as the neighbouring fields.
-    ''' </summary>
     Dim dgvActiveRow As Integer
     Public loadDone As Boolean = False
     Private dgvActiveCol As Integer
@@ -161,10 +138,6 @@ Partial Public Class ValveSequenceForm
     Private vnPOS As Integer
     Private vnSPACE As Integer = 40
     Private _valveNumberOffsetMargin As Integer = 0
-    ''' <summary>
-    ''' This field has no As clause, so its type is Object holding a boxed Integer. Arithmetic on it
-    ''' is late-bound and needs Option Strict Off to compile.
-    ''' </summary>
     Private vnTOP = 20
     Private dgvCellEditing As Boolean = False
 
@@ -172,11 +145,6 @@ Partial Public Class ValveSequenceForm
     ' This constant is the number of rows users can add to PM to edit and run
     '======================================================================================
 
-    ''' <summary>
-    ''' Field initializers such as the brushes and fonts run before this body. Every control field
-    ''' is still Nothing until InitializeComponent returns, so nothing may touch a control before
-    ''' that call.
-    ''' </summary>
     Public Sub New()
         InitializeComponent()
     End Sub

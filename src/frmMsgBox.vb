@@ -1,7 +1,7 @@
 Option Explicit On
 Imports System.Math
 ''' <summary>
-''' Progrss Bar for upgrading firmware
+''' Progress bar for upgrading firmware
 ''' </summary>
 ''' <remarks></remarks>
 Public Class frmMsgBox
