@@ -138,7 +138,7 @@ Partial Public Class ValveSequenceForm
     Private vnPOS As Integer
     Private vnSPACE As Integer = 40
     Private _valveNumberOffsetMargin As Integer = 0
-    Private vnTOP = 20
+    Private vnTOP As Integer = 20
     Private dgvCellEditing As Boolean = False
 
     '======================================================================================
