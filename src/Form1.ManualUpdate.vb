@@ -67,14 +67,14 @@ Partial Public Class Form1
             ' recValve(0..4) holds the bytes from the previous call. Comparing them with
             ' bufferOUT(2..6) finds bits that turned on or off.
             For j = 0 To 4
-                Dim Add As Byte = USB.bufferOUT(2 + j)
+                Dim bits As Byte = USB.bufferOUT(2 + j)
 
-                If Add <> recValve(j) Then
+                If bits <> recValve(j) Then
                     Dim k As Integer
                     For k = 0 To 7
                         ' A bit that is set now but was clear before starts a timed step. Only the
                         ' lowest changed bit in a byte is acted on per call.
-                        If (Add And CLng(2 ^ k)) = (2 ^ k) And (recValve(j) And CLng(2 ^ k)) = 0 Then
+                        If (bits And CLng(2 ^ k)) = (2 ^ k) And (recValve(j) And CLng(2 ^ k)) = 0 Then
 
                             ' There is one shared start time, so a later turn-on restarts the
                             ' timing for whatever turns off next.
@@ -192,7 +192,7 @@ Partial Public Class Form1
                             Exit For
                         End If
                         'End record time, and add to StepGrid
-                        If (Add And CLng(2 ^ k)) = 0 And (recValve(j) And CLng(2 ^ k)) = (2 ^ k) Then
+                        If (bits And CLng(2 ^ k)) = 0 And (recValve(j) And CLng(2 ^ k)) = (2 ^ k) Then
                             Dim recEnd As Date = Now
                             Dim recTime As TimeSpan = recEnd.Subtract(recStart)
 
@@ -271,7 +271,7 @@ Partial Public Class Form1
                         End If
                     Next
                 End If
-                recValve(j) = Add
+                recValve(j) = bits
                 mnuProject.Visible = True
                 sprProject.Visible = True
             Next
